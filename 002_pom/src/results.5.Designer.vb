@@ -1,0 +1,65 @@
+Partial Class results
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ToolStripMyomlab As System.Windows.Forms.ToolStrip
+    Friend WithEvents myomlabTSBLabel As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents myLinkTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents myOMlabPasteTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents myOMlabPasteHelpTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents Dec0TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Dec1TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Dec2TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Dec3TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Dec4TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Dec5TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Dec6TSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ContextMenuStripSubModels As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents Submodel1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents snipTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WINDOW7TSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents LBLannotation As System.Windows.Forms.Label
+    Friend WithEvents AnnotationText As System.Windows.Forms.TextBox
+    Friend WithEvents ToolStripLabel3 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripLabel4 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents DecIncTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DecDecTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DecIncTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DecDecTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AutoTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WidenTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoFillData As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ExitFullScreenTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TextbookmenuTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents cycleTimeUnit3 As System.Windows.Forms.RadioButton
+    Friend WithEvents CycleTimeUnit2 As System.Windows.Forms.RadioButton
+    Friend WithEvents cycleTimeUnit1 As System.Windows.Forms.RadioButton
+    Friend WithEvents SolveDecTreeTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Version4ColorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BackgroundColorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents Version5DefaultCOlorsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditDecTreeTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyTableWithHeadersTSM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TSCBfont As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents TSCBfontSize As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents FontDialog1 As System.Windows.Forms.FontDialog
+    Friend WithEvents TitleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents myomlabTSB As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents copyCellTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabel5 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents PreviousTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents NextFileTSB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents squeezeTSM As System.Windows.Forms.ToolStripMenuItem
+
+End Class

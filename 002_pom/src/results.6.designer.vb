@@ -1,0 +1,5 @@
+Partial Class results
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+End Class
