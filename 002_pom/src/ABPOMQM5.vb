@@ -1974,7 +1974,7 @@ OwnPredecessor:
     ''' col0mult widths when col0mult is not 0. A negative zintype skips the final width and window
     ''' height step. A grid with no rows returns at once, since row 0 supplies the row height.
     ''' </summary>
-    Public Sub ssSetGridSizes(curgrid As DataGridView, zintype As Single, col0mult As Single, extra2 As Integer)
+    Public Sub ssSetGridSizes(curgrid As DataGridView, zintype As Single, Optional col0mult As Single = 0, Optional extra2 As Integer = 0)
         Dim heightMode As Integer, extraHeight As Integer
         ' This is a run-time conversion (Option Strict Off), so the grid must sit directly on a
         ' Form.
@@ -3342,7 +3342,7 @@ DisplayFailed:
     ''' outputWindow, so x must sit directly on one. The title becomes yptitle plus "solution" or
     ''' "Solution", as set_firstChar decides.
     ''' </summary>
-    Public Sub ssAllowInput(x As DataGridView, allow_type As Integer)
+    Public Sub ssAllowInput(x As DataGridView, Optional allow_type As Integer = 0)
         Dim outWin As outputWindow
         Dim col As Integer
         For col = 0 To x.ColumnCount - 1

@@ -598,7 +598,7 @@ ErrorHandler:
 
         ' Chr$(34) is the double quote. It is refused here; any other key marks the title as
         ' changed.
-        If KeyAscii = Asc(Chr$(34)) Then 'Don't start title with a " mark.
+        If KeyAscii = Asc(Chr(34)) Then 'Don't start title with a " mark.
             MsgBox("You may not use double quotes for any names. - Try a single quote")
             KeyAscii = 0
         Else

@@ -14,6 +14,12 @@ Partial Public Class results
         Dim emes2 As String
         Dim emes3 As String = "", emes4 As String = "", emes5 As String = ""
         Dim s, t As Integer
+        Dim x, y, j, l, cnt2, maxcount, numrows, errnum, arcdirections, lastnode, nCategories As Integer
+        Dim c, k, m, n, q, z As Object
+        Dim sum1, sum2, sum3, sum4, sum5, sump, avg, max2, maxpos, tim, arate, srate, servers, popsize, sumvol As Double
+        Dim tbase, tlast, ibase, meandiff, stdev, cycleTime, tdif, verysmall, levelx, levlast As Double
+        Dim h_string, value_string, mess1, xxx, yyy As String
+        Dim noFreq As Boolean
 
         ' Any runtime error, such as an index out of range, goes to the general report with code
         ' 30.

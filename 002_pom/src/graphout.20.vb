@@ -4,7 +4,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class graphout
     Inherits System.Windows.Forms.Form
 
-    Const SRCCOPY As Integer = &HCC0020 ' (DWORD) dest = source
 
     Public Structure constraintpoints
         Public i_con_type As Integer

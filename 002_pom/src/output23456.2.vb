@@ -5,6 +5,7 @@ Partial Module output23456
     ''' remaining rows.
     ''' </summary>
     Sub createresults2()
+        Dim row0 As Boolean
         Dim rowShown As Integer, r0 As Integer, wr As Integer, itemIndex As Integer, ncol2 As Integer, factor1 As Integer, deltaRows As Integer
         Dim identation, c, item, yp0, ycol_end, f, m, nocol, ncol1, delta
         Dim y As String

@@ -15,6 +15,7 @@ Partial Module solvePOM
         Dim ib As Object
         Dim jmax As Integer
         Dim lr As Integer
+        Dim t As Integer
 
         ' In this mode jobJolveKRM does the work and formtiming stays Nothing, so the
         ' scroll-height block at the end is skipped.
