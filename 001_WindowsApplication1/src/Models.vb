@@ -101,4 +101,41 @@ Module Models
     Public Sub set_sd()
 
     End Sub
+
+    ''' <summary>
+    ''' Finite population, s servers (model 8 is the one-server case). Data: arrival rate per
+    ''' customer in B6, service rate B7, servers B8, population B9, then the server and waiting
+    ''' costs. Lq and P0 are computed here; the rest follow from them, with the effective arrival
+    ''' rate lambda * (N - L) and L = Lq + lambda_eff / mu, so L = (mu Lq + N lambda) / (mu + lambda).
+    ''' </summary>
+    Public Sub queue_model9()
+        Dim cost As String
+        module_name = "Waiting Lines"
+        sheet_heading(If(submodel = 8, "M/M/1 with a Finite Population", "M/M/s with a Finite Population"))
+        data_rows(2, nrows, 1)
+        bold_label(4, 4, 2, "", 0)
+        xlSheet.Cells(6, 4) = "Average server utilization"
+        xlSheet.Cells(6, 5) = "=E12/(B8*B7)"
+        xlSheet.Cells(7, 4) = "Average number in the queue(Lq)"
+        xlSheet.Cells(7, 5) = finite_queue_Lq(a(2, 1), a(3, 1), a(5, 1), a(4, 1))
+        xlSheet.Cells(8, 4) = "Average number in the system(Ls)"
+        xlSheet.Cells(8, 5) = "=(B7*E7+B9*B6)/(B7+B6)"
+        xlSheet.Cells(9, 4) = "Average time in the queue(Wq)"
+        xlSheet.Cells(9, 5) = "=E7/E12"
+        xlSheet.Cells(10, 4) = "Average time in the system(Ws)"
+        xlSheet.Cells(10, 5) = "=E8/E12"
+        xlSheet.Cells(11, 4) = "Probability (% of time) system is empty (P0)"
+        xlSheet.Cells(11, 5) = finite_queue_PO(a(2, 1), a(3, 1), a(5, 1), a(4, 1))
+        xlSheet.Cells(12, 4) = "Effective arrival rate"
+        xlSheet.Cells(12, 5) = "=B6*(B9-E8)"
+        ' The server and waiting costs are the last two data rows.
+        If minmaxtog = 2 Then
+            cost = "=B8*" & cell_name(nrows + 3, 2) & "+"
+            xlSheet.Cells(13, 4) = "Cost (Labor + # WAITING*wait cost)"
+            xlSheet.Cells(13, 5) = cost & "E7*" & cell_name(nrows + 4, 2)
+            xlSheet.Cells(14, 4) = "Cost (Labor + # IN SYSTEM*wait cost)"
+            xlSheet.Cells(14, 5) = cost & "E8*" & cell_name(nrows + 4, 2)
+            format_dollar(13, 5, 14, 5)
+        End If
+    End Sub
 End Module

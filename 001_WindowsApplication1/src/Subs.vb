@@ -313,4 +313,39 @@ Module Subs
         trowstopname = "$" & Trim(Str(rowstart + numrows))
         colraangeFix = colnamestart & trownamestart & ":" & colnamestop & trowstopname
     End Function
+
+    ''' <summary>
+    ''' Empties the active sheet, so a model is laid out on a clean sheet.
+    ''' </summary>
+    Public Sub clearsheet2()
+        xlBook.ActiveSheet.Cells.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Starts a model on a clear sheet: the problem title in row 1, the message box over row 2,
+    ''' the module and model in row 3 and the Data label in row 4. Data row i goes on sheet row
+    ''' i + 4.
+    ''' </summary>
+    Public Sub sheet_heading(ByVal modelname As String)
+        clearsheet()
+        bold_label(1, 1, 0, yptitle, color_problemtitle)
+        CreateTextbox(0, 0, "")
+        bold_label(3, 1, 0, module_name & " - " & modelname, color_module)
+        bold_label(4, 1, 1, "", 0)
+    End Sub
+
+    ''' <summary>
+    ''' Data rows first to last: the row name in column A and columns 1 to numcols of a from
+    ''' column B on, framed in the data color.
+    ''' </summary>
+    Public Sub data_rows(ByVal first As Integer, ByVal last As Integer, ByVal numcols As Integer)
+        Dim r, c As Integer
+        For r = first To last
+            xlSheet.Cells(r + 4, 1) = rname(r)
+            For c = 1 To numcols
+                xlSheet.Cells(r + 4, c + 1) = a(r, c)
+            Next c
+        Next r
+        colorBorder(xlSheet.Range(rowcolraange2(False, first + 4, 1, last - first + 1, numcols + 1)), color_data)
+    End Sub
 End Module

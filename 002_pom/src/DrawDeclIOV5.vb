@@ -2,7 +2,7 @@
 ''' The problem that is open: its module and options, the data grid's size, names and values, and
 ''' the display and textbook settings that every window reads.
 ''' </summary>
-Module DrawDeclIOV5
+Partial Module DrawDeclIOV5
     ' the problem
     Public yext As String
     Public yext2 As String

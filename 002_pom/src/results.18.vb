@@ -177,6 +177,7 @@ loopit:
 finish:
         ' Clearing first lets the menu be rebuilt without duplicate items.
         MODULEtsm.DropDownItems.Clear()
+        TreeView1.Nodes.Clear()
 
         'do the extensions
         For L = 2 To y
@@ -290,6 +291,7 @@ finish:
                     .Tag = L
                 End With
                 MODULEtsm.DropDownItems.Add(menuitem)
+                TreeView1.Nodes.Add(g)
                 getExtension(mmenu(k))
                 setModuleSubmenu32(False, True, jx)
             Else

@@ -178,7 +178,7 @@ Partial Public Class results
                 folder = 0
 
                 ' The converter gets the temp file and the target name joined by "$".
-                Process.Start(pathname(appPath) & "convtoExcel.exe ", tempfile & "$" & fName)
+                Process.Start(pathname(appPath) & "convtoExcel.exe", tempfile & "$" & fName)
 
             Case "id_saveas"
                 saveit(0)

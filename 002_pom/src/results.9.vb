@@ -592,6 +592,12 @@ Partial Public Class results
                 submenu(2) = "Sample Size for Time Studies"
                 submenu(3) = "Sample Size for Work Sampling"
         End Select
+        ' The module's node, added last to the tree, gets the models as children.
+        If buildTree Then
+            For io = 1 To iEnd
+                TreeView1.Nodes(TreeView1.Nodes.Count - 1).Nodes.Add(submenu(io)).Tag = io
+            Next
+        End If
         'Add submenu to submenubar
         Dim i As Integer
         i = iEnd

@@ -103,7 +103,7 @@ readSqcData:
                     Next
                     currentRow = MyReader.ReadFields
                     For i = 0 To 11
-                        SQCdata2(i + 13) = currentRow(i)
+                        SQCdata2(i + 14) = currentRow(i)
                     Next
                     currentRow = MyReader.ReadFields
                     currentRow = MyReader.ReadFields
