@@ -44,7 +44,10 @@ Public Class DataGridViewPrinter
             previewDialog.Width = 900
             previewDialog.Height = 700
             previewDialog.Document = DocToPrint
+            Dim controller As PrintController = DocToPrint.PrintController
             previewDialog.ShowDialog()
+            ' Mono's preview leaves its own controller on the document, which later prints would use.
+            DocToPrint.PrintController = controller
         ElseIf quick Then
             DocToPrint.Print()
         Else

@@ -25,6 +25,19 @@ Partial Module DrawDeclIOV5
         If yext = "FOR" Then rows = rows + 2
         If yext = "FOR" And submodel = 2 Then cols = cols + 1
         If yext = "INV" And (submodel = 0 Or submodel = 5 Or submodel = 10) Then rows = rows - 5
+        ' A decision tree is edited in nodes; it goes, one branch a row, into the rows of a and
+        ' yrname that frmDecTree.resetTree reads back.
+        If yext = "DEC" And submodel = 3 Then
+            rows = maxnode
+            ReDim a(maxnode + 15, 11)
+            ReDim Preserve yrname(maxnode + 20)
+            For i As Integer = 1 To maxnode
+                yrname(i) = nodes(i).name
+                a(i, 1) = nodes(i).startNode : a(i, 2) = nodes(i).endNode : a(i, 3) = nodes(i).children
+                a(i, 4) = nodes(i).parent : a(i, 5) = nodes(i).positionInParentSet : a(i, 6) = nodes(i).probability
+                a(i, 7) = nodes(i).cost : a(i, 8) = If(nodes(i).decisionNode, 1, 0) : a(i, 9) = nodes(i).level
+            Next
+        End If
 
         t.Add(ioMarker)
         t.Add("module=" & ioEncode(yext))
@@ -59,7 +72,7 @@ Partial Module DrawDeclIOV5
     ''' <summary>
     ''' Reads a problem file written by ioWrite into the problem globals. Returns False, with the
     ''' open problem left as it was, when the file is missing, is not a problem file or is cut
-    ''' short. Shows nothing; the caller reports.
+    ''' short, after the program's file message (errors code 9), whose Retry reads it again.
     ''' </summary>
     Public Function ioRead(ByVal fileName As String) As Boolean
         Dim lines() As String
@@ -75,7 +88,7 @@ Partial Module DrawDeclIOV5
 
         Try
             lines = File.ReadAllLines(fileName)
-            If lines.Length = 0 OrElse lines(0) <> ioMarker Then Return False
+            If lines.Length = 0 OrElse lines(0) <> ioMarker Then Throw New InvalidDataException(ioMarker)
             rExt = ioDecode(ioTake(lines, p, "module"))
             rSubmodel = ioInteger(ioTake(lines, p, "submodel"))
             rMethod = ioInteger(ioTake(lines, p, "method"))
@@ -106,8 +119,9 @@ Partial Module DrawDeclIOV5
             End If
             rUsage = ioReadNumbers(lines, p, "krmUsage")
             rItemDes = ioReadList(lines, p, "krmItemDes")
-            If lines(p) <> "end" Then Return False
+            If lines(p) <> "end" Then Throw New InvalidDataException("end")
         Catch
+            If errors(9, fileName) = MsgBoxResult.Retry Then Return ioRead(fileName)
             Return False
         End Try
 

@@ -5,6 +5,16 @@ Public Class EnhancedPrintPreviewDialog
     ''' Runs only once; a second run would find no "printToolStripButton" and fail on its Text.
     ''' </summary>
     Private Sub myPrintPreview_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono's dialog has a ToolBar first instead, whose own print button (tagged 0) does nothing;
+        ' its preview leaves the preview controller on the document, so printing needs a standard one.
+        If ShowCounter And TypeOf Controls(0) Is ToolBar Then
+            AddHandler CType(Controls(0), ToolBar).ButtonClick, Sub(s, a)
+                                                                      If Not a.Button.Tag.Equals(0) Then Exit Sub
+                                                                      Document.PrintController = New Printing.StandardPrintController
+                                                                      MyPrintItemClicked(s, a)
+                                                                  End Sub
+            ShowCounter = False
+        End If
         If ShowCounter = True Then
             ' Assumes the second control is the toolbar, or the cast throws.
             Dim mytoolstrip As ToolStrip = CType(Me.Controls(1), ToolStrip)

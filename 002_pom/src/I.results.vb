@@ -14,7 +14,7 @@ Partial Public Class results
         Dim emes2 As String
         Dim emes3 As String = "", emes4 As String = "", emes5 As String = ""
         Dim s, t As Integer
-        Dim x, y, j, l, cnt2, maxcount, numrows, errnum, arcdirections, lastnode, nCategories As Integer
+        Dim x, y, j, l, cnt2, maxcount, numrows, errnum, arcdirections, lastnode As Integer
         Dim c, k, m, n, q, z As Object
         Dim sum1, sum2, sum3, sum4, sum5, sump, avg, max2, maxpos, tim, arate, srate, servers, popsize, sumvol As Double
         Dim tbase, tlast, ibase, meandiff, stdev, cycleTime, tdif, verysmall, levelx, levlast As Double
@@ -1286,8 +1286,8 @@ relDone:
                 GoTo DataCheckerErrors
             End If
             sum2 = 0
-            ' Frequencies are summed over nCategories rows, not nrows.
-            For x = 1 To nCategories
+            ' Frequencies are summed over the category rows, as slvsimout does.
+            For x = 1 To nrows
                 sum2 = sum2 + a(x, 2)
             Next x
             If sum2 = 0 Then

@@ -246,7 +246,8 @@ Partial Public Class dataFormV5
             If line > 0 And yext = "LIN" Then
 
                 Dim s As String = lp_makeEquation(line - 1)
-                Problem.Item((Problem.ColumnCount - 1), line).Value = s
+                ' Mono raises CellValueChanged for an equal new string too, so only a change is written.
+                If CStr(Problem.Item((Problem.ColumnCount - 1), line).Value) <> s Then Problem.Item((Problem.ColumnCount - 1), line).Value = s
             End If
             currentproblemText = sender.currentcell.value
             dataHasBeenModified = True

@@ -217,7 +217,8 @@ Partial Public Class dataFormV5
         If DrawDeclIOV5.yext = "LAY" And Rowx >= DrawDeclIOV5.ncols + 1 And DrawDeclIOV5.minmaxtog = 1 Then
             If Problem.CurrentCell.ColumnIndex <> 0 Then
                 DrawDeclIOV5.a(DrawDeclIOV5.ncols + Problem.CurrentCell.ColumnIndex + 1, Rowx - DrawDeclIOV5.ncols - 1) = hVal(inTextr)
-                Problem.Item(Rowx - DrawDeclIOV5.ncols - 1, DrawDeclIOV5.ncols + Problem.CurrentCell.ColumnIndex).Value = hVal(inTextr)
+                ' Mono raises CellValueChanged for an equal value too, so only a change is written.
+                If CStr(Problem.Item(Rowx - DrawDeclIOV5.ncols - 1, DrawDeclIOV5.ncols + Problem.CurrentCell.ColumnIndex).Value) <> CStr(hVal(inTextr)) Then Problem.Item(Rowx - DrawDeclIOV5.ncols - 1, DrawDeclIOV5.ncols + Problem.CurrentCell.ColumnIndex).Value = hVal(inTextr)
             Else
                 Problem.Item(Rowx - DrawDeclIOV5.ncols - 1, DrawDeclIOV5.ncols + Problem.CurrentCell.ColumnIndex).Value = inTextr
             End If

@@ -349,11 +349,15 @@ Partial Public Class graphout
         ' size.
         ' By adding the functionality above, we fix this.
         If scaled = False Then scaleMe()
-        If yext = "LEA" Then
-            gr.DrawLine(myPen, x1, y1, x2, y2)
-        Else
-            gr.DrawLine(myPen, x1, y1, x2, y2)
-        End If
+        ' Mono widens a pen thinner than a pixel to one pixel of the y scale and then stretches it
+        ' by the x scale, so steep lines came out many pixels wide; the line is drawn in pixels.
+        Dim m As Drawing2D.Matrix = gr.Transform
+        Dim pts() As PointF = {New PointF(x1, y1), New PointF(x2, y2)}
+        m.TransformPoints(pts)
+        gr.ResetTransform()
+        myPen.Width = 1
+        gr.DrawLine(myPen, pts(0), pts(1))
+        gr.Transform = m
     End Sub
 
 

@@ -31,10 +31,11 @@ Partial Public Class results
         Me.PreviousTSB.Enabled = False
         ' Adds a backslash only when fileLocation lacks one, so the pattern has exactly one
         ' separator before "*.".
+        ' Files are saved with the extension in lower case, which Mono's Dir matches by case.
         If rightx(fileLocation, 1) = "\" Then
-            jjj = Dir(fileLocation & "*." & yext, FileAttribute.Normal)
+            jjj = Dir(fileLocation & "*." & LCase(yext), FileAttribute.Normal)
         Else
-            jjj = Dir(fileLocation & "\*." & yext, FileAttribute.Normal)
+            jjj = Dir(fileLocation & "\*." & LCase(yext), FileAttribute.Normal)
         End If
         While jjj <> ""
             filenumber = filenumber + 1

@@ -75,7 +75,9 @@ Partial Public Class results
                     End If
                     ' The form is docked left and then placed at the origin. It is undocked again
                     ' after the extra-window captions are set.
-                    output1.Dock = DockStyle.Left
+                    ' A maximized form (the LIN step tableau) already fills the area; docking it
+                    ' sets off a minute of resize and layout passes under Mono.
+                    If output1.WindowState <> FormWindowState.Maximized Then output1.Dock = DockStyle.Left
 
                     output1.Top = 0
                     output1.Left = 0

@@ -59,8 +59,8 @@ Partial Public Class results
                 addonr = nsel(i)
                 iend = i + addonr + offsetr - addtoprow
                 ' Copy from the highest index down, so each source entry is read before the shift
-                ' overwrites it.
-                For incR = R To iend + 1 - offsetr Step -1
+                ' overwrites it. The last row moves down by addonr, past the rows added below.
+                For incR = R - 1 + extraRows + addonr To iend + 1 - offsetr Step -1
                     yrname(incR + offsetr) = yrname(incR + offsetr - addonr)
                     ' nsp is the number of model columns moved with each row. AGG always moves 4
                     ' and LOT moves 2.
@@ -285,8 +285,8 @@ Partial Public Class results
             colVisible(incC) = ms.Columns.Item([incC]).Visible
             colWidth(incC) = ms.Columns.Item([incC]).Width
         Next incC
-        ' LIN, MIX and INT recreate the grid with one column fewer than it had.
-        If yext <> "LIN" And yext <> "MIX" And yext <> "INT" Then
+        ' LIN, MIX, INT and FOR submodel 1 recreate the grid with one column fewer than it had.
+        If yext <> "LIN" And yext <> "MIX" And yext <> "INT" And Not (yext = "FOR" And submodel = 1) Then
             ssCreate(ms, R - baserowdel - 1, C)
         Else
             ssCreate(ms, R - baserowdel - 1, C - 1)

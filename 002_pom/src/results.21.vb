@@ -362,7 +362,7 @@ ioerror:
         iback = MsgBox(mymessage, , msgTitle & dlgmess)
     End Sub
 
-    Private Sub PasteFromMyOMtsm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteFromMyOMtsm.Click, myOMlabPasteTSB.Click
+    Private Sub PasteFromMyOMtsm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteFromMyOMtsm.Click, myOMlabPasteTSB.Click, PasteFromMyomlabTSM.Click
         myOMlabPaste.myomlabPaste(0)
         dataform.loadDataGrid()
     End Sub

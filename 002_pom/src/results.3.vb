@@ -61,6 +61,8 @@ Start:
                 Exit Sub
             End If
         End If
+        ' A book chosen in the Options dialog after book 1 finds the menu hidden.
+        TextbookmenuTSM.Visible = True
         Dim col3item, col2RowNumber As String
         Dim col2RowType As Single
         Dim lastMenuItem4Module As Integer

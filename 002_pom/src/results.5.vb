@@ -177,8 +177,9 @@ Partial Public Class results
 
                 folder = 0
 
-                ' The converter gets the temp file and the target name joined by "$".
-                Process.Start(pathname(appPath) & "convtoExcel.exe", tempfile & "$" & fName)
+                ' The converter gets the temp file and the target name joined by "$", quoted so that
+                ' spaces and backslashes in the names pass as one argument.
+                Process.Start(pathname(appPath) & "convtoExcel.exe", """" & tempfile & "$" & fName & """")
 
             Case "id_saveas"
                 saveit(0)
@@ -302,9 +303,9 @@ Partial Public Class results
                 rInstructionv5.ForeColor = System.Drawing.Color.Black
                 cancel_was_pushed = False
                 output1.Label1.Visible = False
-                ' And binds tighter than Or, so this reads as (DEC with modelNum 4) or (INV with
-                ' submodel 10 and Eldavex).
-                If yext = "DEC" And modelNum = 4 Or (yext = "INV" And submodel = 10 And Eldavex = True) Then
+                ' And binds tighter than Or, so this reads as (DEC submodel 4 with modelNum 4) or
+                ' (INV with submodel 10 and Eldavex).
+                If yext = "DEC" And submodel = 4 And modelNum = 4 Or (yext = "INV" And submodel = 10 And Eldavex = True) Then
                     resetDecAnalDatatoModel4()
                 End If
                 ' id_endsolve keeps the selection and the window flags. The other edit commands

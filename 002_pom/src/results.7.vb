@@ -730,6 +730,8 @@ resubset1:
                 Case 9
                     nend = 3
             End Select
+            ' The grid has columns 0 to 2 here; methods 4 and 9 show column 3 as well.
+            If dataform.Problem.ColumnCount < nend + 1 Then dataform.Problem.ColumnCount = nend + 1
             For e = 0 To nend
                 dataform.Problem.Columns(e).Visible = True
             Next e

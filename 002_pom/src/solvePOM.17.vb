@@ -75,6 +75,8 @@ Partial Module solvePOM
 
         ycname(1) = "Parameter"
         ycname(2) = "Value"
+        ' The grid was reloaded from the payoff table before this ran, so it is loaded again.
+        dataform.loadDataGrid()
         dataform.Problem(0, 0).Value = yrname(1)
         dataform.Problem(0, 1).Value = yrname(2)
         dataform.Problem(0, 2).Value = ""

@@ -781,7 +781,9 @@ getloop1:
         End If
 
         colstop = DrawDeclIOV5.ncols
-        If ABPOMQM5.istep = 1 Then colstop = br
+        ' br already counts any dummy column, which the loop below adds again; ncols counts the
+        ' supply column, which it leaves out.
+        If ABPOMQM5.istep = 1 Then colstop = br + 1 - ABPOMQM5.dummycol
         For rownum = 1 To rowstop
             For v = 1 To colstop - 1 + ABPOMQM5.dummycol
                 ssvals.Columns(v).HeaderText = DrawDeclIOV5.ycname(v)

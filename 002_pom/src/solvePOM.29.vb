@@ -203,6 +203,9 @@ por100:
                 ' stays below s / h. Example: s = 100, h = 2 gives 50. Demand 20 two periods out
                 ' adds 40.
                 oq = s / h
+                ' This rule writes only the periods that start a lot, so the lots an earlier rule
+                ' left in qlot are cleared first.
+                Array.Clear(qlot, 0, qlot.Length)
                 k = 1
                 j = 1 'j = period counter
 

@@ -27,6 +27,8 @@ Partial Module solvePOM
 
         If Krajewski Then mrpSolveKRM() : Exit Sub
 
+        ' The six item columns, level to minimum quantity, come before the periods (a(i, j + 6)).
+        mtrx2data = 6
         ABPOMQM5.nPds = ncols - mtrx2data
 
         ndx12 = nrows

@@ -376,8 +376,9 @@ begin_Schedule_Jobs:
         i1 = (Row + 1)
         ' Rows beyond the grid are ignored.
         If i1 > Problem.RowCount Then Exit Sub
-        Problem.Columns(0).HeaderText = ycn(varBasic(i1 - 1))
-        If i1 = 1 Then Problem.Columns(0).HeaderText = "Z"
+        ' Each row is labelled with its basic variable, the first row with Z.
+        Problem(0, Row).Value = ycn(varBasic(i1 - 1))
+        If i1 = 1 Then Problem(0, Row).Value = "Z"
         For zzz = 1 To var
             zt = dlp(i1 - addtoprow, zzz)
             Problem(zzz, Row).Value = hFrmt(zt)

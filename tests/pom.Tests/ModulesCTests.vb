@@ -1,0 +1,153 @@
+Public Class ModulesCTests
+    Private Shared ReadOnly Property Main As results
+        Get
+            Return pom.My.MyProject.Forms.results
+        End Get
+    End Property
+
+    <Fact>
+    Sub MM1QueueFollowsTheTextbookFormulas()
+        Ui.Run(Sub()
+                   NewProblem("Waiting Lines", "M/M/1  (exponential service times)", 0)
+                   Enter({Nothing}, {2}, {3})
+                   Solve()
+                   Assert.Equal("1.33", Beside("Average number in the queue"))   ' 2²/(3·(3-2))
+                   Assert.Equal("2", Beside("Average number in the system"))
+                   Assert.Equal(".67", Beside("Average time in the queue"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub CriticalPathIsTheLongestChain()
+        Ui.Run(Sub()
+                   dataform.cellhasbeenmodified = False   ' as the grid leaves it after an edit
+                   NewProblem("Project Management (PERT/CPM)", "Single Time Estimate", 4)
+                   Enter({Nothing, Nothing, Nothing, Nothing, Nothing, 3, Nothing, Nothing, Nothing, "-"},
+                         {Nothing, Nothing, Nothing, Nothing, Nothing, 4, Nothing, Nothing, Nothing, "A"},
+                         {Nothing, Nothing, Nothing, Nothing, Nothing, 2, Nothing, Nothing, Nothing, "A"},
+                         {Nothing, Nothing, Nothing, Nothing, Nothing, 5, Nothing, Nothing, Nothing, "B", "C"})
+                   Solve()
+                   Assert.Equal("12", Shown("Project", 6))   ' A-B-D: 3 + 4 + 5
+                   Assert.Equal("2", Shown("C", 15))         ' slack of C
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub MinimumSpanningTreeTakesTheCheapestArcs()
+        Ui.Run(Sub()
+                   NewProblem("Networks", "Minimum Spanning Tree", 4)
+                   Enter({1, 2, 1}, {1, 3, 3}, {2, 3, 1}, {3, 4, 2})
+                   Main.scrollTexts1.Value = 1
+                   Solve()
+                   Assert.Equal("4", Shown("Total", 5))
+                   Assert.Equal("Y", Shown("Branch 3", 4).Trim())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub PChartLimitsAreThreeSigmaAroundPBar()
+        Ui.Run(Sub()
+                   NewProblem("Quality Control", "p-Charts", 3)
+                   Enter({5}, {10}, {15})
+                   Main.scrollTexts1.Value = 100
+                   Main.Combo1.SelectedIndex = 1   ' 3 sigma
+                   Solve()
+                   ' pbar = 30/300 = .1, sigma = sqrt(.1·.9/100) = .03
+                   Assert.Equal(".19", Beside("UCL"))
+                   Assert.Equal(".01", Beside("LCL"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub MixedSystemMultipliesItsParallelStages()
+        Ui.Run(Sub()
+                   NewProblem("Reliability", "Mixed", 2, 2)
+                   Enter({0.9, 0.8}, {0.5, 0})
+                   Solve()
+                   Assert.Equal(".95", Shown("Prll System Rel", 1))   ' 1 - .1·.5
+                   Assert.Equal(".76", Shown("Overall Reliability", 1))   ' .95·.8
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub SimulationTurnsFrequenciesIntoCumulativeProbabilities()
+        Ui.Run(Sub()
+                   NewProblem("Simulation", "", 3, 10)
+                   Enter({1, 2}, {2, 3}, {3, 5})
+                   Solve()
+                   Assert.Equal(".5", Shown("Category 2", 4))
+                   Assert.Equal("2.3", Shown("Total", 5))      ' expected value 1·.2 + 2·.3 + 3·.5
+                   Assert.Equal("10", Shown("Total", 6))       ' all trials counted
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub TimeStudyAddsTheAllowanceToTheNormalTime()
+        Ui.Run(Sub()
+                   NewProblem("Work Measurement", "Time Study", 2, 3)
+                   Enter({100, 2, 3, 4}, {120, 5, 5, 5})
+                   Main.scrollTexts1.Value = 10
+                   Solve()
+                   Assert.Equal("9", Shown("Normal proc time", 3))   ' 3·1.0 + 5·1.2
+                   Assert.Equal("9.9", Shown("Standard time", 3))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub NaiveForecastRepeatsTheLastValue()
+        Ui.Run(Sub()
+                   NewProblem("Forecasting", "Time Series Analysis", 4)
+                   Enter({10}, {12}, {15}, {14})
+                   Main.Combo1.SelectedIndex = 0
+                   Solve()
+                   Assert.Equal("14", Shown("next period", 1))
+                   Assert.Equal("2", Shown("MAD", 1))    ' errors 2, 3, -1
+               End Sub)
+    End Sub
+
+    ' dataChecker: each failing check shows its message and keeps the data screen (one switch of
+    ' module per run, as a new run starts with no unsaved problem).
+    <Fact>
+    Sub InputChecksStopTheSolveWithTheirMessage()
+        Ui.Run(Sub()
+                   NewProblem("Waiting Lines", "M/M/1  (exponential service times)", 0)
+                   Enter({Nothing}, {0}, {3})
+                   Solve()
+                   Assert.Contains(Ui.Messages, Function(m) m.Contains("The arrival rate must be greater than 0."))
+                   Enter({Nothing}, {3}, {3})
+                   Solve()
+                   Assert.Contains(Ui.Messages, Function(m) m.Contains("The service rate must be strictly greater than the arrival rate."))
+               End Sub)
+        Ui.Run(Sub()
+                   NewProblem("Reliability", "Mixed", 2, 2)
+                   Enter({1.5, 0.8})
+                   Solve()
+                   Assert.Contains(Ui.Messages, Function(m) m.Contains("All values must be probabilities between 0 and 1"))
+               End Sub)
+        Ui.Run(Sub()
+                   NewProblem("Quality Control", "p-Charts", 3)
+                   Enter({5}, {120}, {15})
+                   Main.scrollTexts1.Value = 100
+                   Solve()
+                   Assert.Contains(Ui.Messages, Function(m) m.Contains("The number of defects in sample 2 is greater than sample size"))
+                   Assert.True(dataform.Visible)
+               End Sub)
+    End Sub
+
+    ' The SIM check sums the frequencies of the category rows: zero frequencies are refused,
+    ' and any positive one passes.
+    <Fact>
+    Sub SimulationCheckSumsTheCategoryFrequencies()
+        Ui.Run(Sub()
+                   NewProblem("Simulation", "", 2, 5)
+                   Enter({1, 0}, {2, 0})
+                   Solve()
+                   Assert.Contains(Ui.Messages, Function(m) m.Contains("The total frequency is zero"))
+                   Ui.Messages.Clear()
+                   Enter({1, 1})
+                   Solve()
+                   Assert.DoesNotContain(Ui.Messages, Function(m) m.Contains("frequency"))
+                   Assert.Equal("5", Shown("Total", 6))
+               End Sub)
+    End Sub
+End Class

@@ -1,0 +1,104 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+
+Public Class PrintGraphTests
+    ''' <summary>
+    ''' File > Print, then Quick Print with the preview's controller on the program's document, so
+    ''' the pages are those the preview shows (Mono wants an installed printer for that: CI adds a
+    ''' CUPS PDF queue). Prntfrm fills its boxes on Activated, which Mono raises only under a
+    ''' window manager, so the test raises it as the window manager would.
+    ''' </summary>
+    Private Shared Function PrintedPages() As Integer
+        Dim doc = DataGridViewPrinter.DocToPrint
+        Dim preview As New PreviewPrintController
+        Dim pages As Integer = -1
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.OfType(Of prntfrm).FirstOrDefault(Function(p) p.Visible)
+                               If f Is Nothing Then Exit Sub
+                               t.Stop()
+                               GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+                               f.infoBtn1.PerformClick()
+                               f.print_info1.Checked = True
+                               f.layoutPortrait.Checked = True
+                               Dim old = doc.PrintController
+                               doc.PrintController = preview
+                               Try
+                                   f.btnQuickprint.PerformClick()
+                                   pages = preview.GetPreviewPageInfo().Length
+                               Finally
+                                   doc.PrintController = old
+                                   f.btnDone.PerformClick()
+                               End Try
+                           End Sub
+        t.Start()
+        pom.My.MyProject.Forms.results.PRINTTSM.PerformClick()
+        Return pages
+    End Function
+
+    <Fact>
+    Sub LongDataGridPrintsOnAsManyPagesAsItsRowsFill()
+        Ui.Run(Sub()
+                   NewProblem("Forecasting", "Time Series Analysis", 90)
+                   DataGridViewPrinter.DocToPrint.DefaultPageSettings.PaperSize = New PaperSize("Letter", 850, 1100)
+                   Dim g = dataform.Problem
+                   Dim rows = g.Rows.Cast(Of DataGridViewRow).Count(Function(r) r.Visible)
+                   ' Each page repeats the caption (1.5 lines of its bold font) and the column headers.
+                   Dim top = CInt(New Font(g.Font, FontStyle.Bold).Height * 1.5) + g.ColumnHeadersHeight
+                   ' Letter less 1" margins top and bottom leaves 900 hundredths of an inch, and the
+                   ' five columns fit its 750 width between the regular margins in one band.
+                   For Each c As DataGridViewColumn In g.Columns
+                       c.Width = 100
+                   Next
+                   Assert.Equal(CInt(Math.Ceiling(rows / ((900 - top) \ g.Rows(1).Height))), PrintedPages())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub SavedGraphImageShowsTheFeasibleRegion()
+        Ui.Run(Sub()
+                   NewProblem("Linear Programming", "", 3, 2)
+                   Enter({3, 5}, {1, 0, Nothing, 4}, {0, 2, Nothing, 12}, {3, 2, Nothing, 18})
+                   Solve()
+                   pom.My.MyProject.Forms.results.WINDOW7TSM.PerformClick()
+                   Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "lpgraph.bmp")
+                   ' What Save as BMP writes: the window's client area copied from the screen.
+                   pom.My.MyProject.Forms.graphout.GetFormImage().Save(file, Imaging.ImageFormat.Bmp)
+                   Using bmp As New Bitmap(file)
+                       Dim cyan = 0
+                       For x = 0 To bmp.Width - 1 Step 4
+                           For y = 0 To bmp.Height - 1 Step 4
+                               If bmp.GetPixel(x, y).ToArgb() = Color.Cyan.ToArgb() Then cyan += 1
+                           Next
+                       Next
+                       Assert.True(cyan > 1000, cyan & " cyan pixels of the feasible region")
+                   End Using
+                   pom.My.MyProject.Forms.results.EDITDATAtsm.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Build (cost 10) leads to an event: 100 with probability 0.6, -40 with 0.4, so 44 - 10 = 34;
+    ''' Wait, switched to a decision node, is worth 20. The root takes the larger, 34.
+    ''' </summary>
+    <Fact>
+    Sub TreeBuiltInTheEditorRollsBackItsExpectedValue()
+        Ui.Run(Sub()
+                   NewProblem("Decision Analysis", "Decision Trees", 0)
+                   Dim t = pom.My.MyProject.Forms.frmDecTree
+                   t.scrollNode.Value = 1 : t.scrollNumToAdd.Value = 2 : t.cmdAddBranches.PerformClick()
+                   t.scrollNode.Value = 2 : t.cmdAddBranches.PerformClick()
+                   t.scrollNode.Value = 2 : t.txtBranchName.Text = "Build" : t.txtProfit.Text = "-10"
+                   t.scrollNode.Value = 3 : t.txtBranchName.Text = "Wait" : t.cmdDecision.PerformClick() : t.txtProfit.Text = "20"
+                   t.scrollNode.Value = 4 : t.txtProb.Text = "0.6" : t.txtProfit.Text = "100"
+                   t.scrollNode.Value = 5 : t.txtProb.Text = "0.4" : t.txtProfit.Text = "-40"
+                   Solve()
+                   Assert.Equal({"Build", "Wait"}, {nodes(2).name, nodes(3).name})
+                   Assert.True(nodes(3).decisionNode)
+                   Assert.Equal(44.0, CDbl(nodes(2).Value), 4)
+                   Assert.Equal(34.0, CDbl(nodes(1).Value), 4)
+                   Assert.Equal(2, nodes(1).childUsed)
+                   pom.My.MyProject.Forms.results.EditDecTreeTSM.PerformClick()
+               End Sub)
+    End Sub
+End Class
