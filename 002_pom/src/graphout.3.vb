@@ -325,13 +325,17 @@ Partial Public Class graphout
 
         Next th
     End Sub
+    ' Text is measured in pixels, as hPrint draws it; under Mono a font measured through the
+    ' graph's scale is built at that scale and fails.
     Private Function hTextHeight(ByVal s As String) As Object
+        If scaled Then unscaleMe()
         StringSize = gr.MeasureString(s, currentFont)
         hTextHeight = StringSize.Height
         hTextHeight = Math.Abs(hTextHeight)
     End Function
 
     Private Function hTextwidth(ByVal s As String) As Object
+        If scaled Then unscaleMe()
         StringSize = gr.MeasureString(s, currentFont)
         hTextwidth = StringSize.Width
         hTextwidth = Math.Abs(hTextwidth)

@@ -64,6 +64,7 @@ Partial Class myOMlabRegForm
         '
         'Button1
         '
+        Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Button1.Location = New System.Drawing.Point(163, 198)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(88, 36)

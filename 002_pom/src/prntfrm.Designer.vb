@@ -312,6 +312,7 @@ Partial Class prntfrm
         '
         'btnCancel
         '
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btnCancel.Location = New System.Drawing.Point(472, 395)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(87, 27)
@@ -321,6 +322,7 @@ Partial Class prntfrm
         '
         'btnDone
         '
+        Me.btnDone.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnDone.Location = New System.Drawing.Point(472, 444)
         Me.btnDone.Name = "btnDone"
         Me.btnDone.Size = New System.Drawing.Size(87, 27)

@@ -168,6 +168,8 @@ Partial Public Class results
                 DeleteColumnsTSM.Enabled = io4
                 ANNOTATEtsm.Enabled = True
                 annotateTSB.Enabled = True
+                ' Options, disabled by a step, come back with new data or the end of the solution.
+                OptionsTSM.Enabled = True
 
             ' Editing and pasting stop during calculation, but the formatting buttons below
             ' stay enabled and the Window menu is shown.
