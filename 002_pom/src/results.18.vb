@@ -79,7 +79,7 @@ errorhandler:
             ' chars), i jumps to 18 and the scan goes on from 17, so the prefix "C:\Users\Me\" is
             ' kept and the shown name is "C:\Users\Me\...\sample problem.pom".
             For i = Len(namein) To 1 Step -1
-                If Mid(namein, i, 1) = "\" Then
+                If Mid(namein, i, 1) = "\" Or Mid(namein, i, 1) = "/" Then
                     If i0 = 0 Then
                         filesname = "..." + rightx(namein, Len(namein) - i + 1)
                         i0 = i0 + 1

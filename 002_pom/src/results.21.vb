@@ -266,6 +266,7 @@ getfolderdone:
         If Len(virname) > 0 Then
             If GetAttr(fname) = FileAttribute.ReadOnly Then
                 MsgBox("This file, " & fname & ", is a read only file. You must use a different file name in order to save the file.", , msgTitle)
+                isSaveit2 = 0
                 GoTo ProcBegin
             End If
         End If

@@ -475,17 +475,15 @@ Start:
                 filename = rightx(filename, nameLen - 1)
                 filename = leftx(filename, nameLen - 2)
             End If
-            ' Test runs and NEXTFILE names skip both the file load and the keystrokes that would
-            ' follow.
+            ' Test runs and NEXTFILE names skip the file load.
             If testversion Then GoTo NOMODULEtoLOAD
             If InStr(UCase(filename), "NEXTFILE") > 0 Then
                 GoTo NOMODULEtoLOAD
             End If
             reset4files(filename) 'sets status line
             Application.DoEvents()
-            ' SendKeys types Alt+F then 1 into whichever window is active, so Show and DoEvents
-            ' must run first. Otherwise the keys may reach another window.
-            Call SendKeys.Send("%f1")
+            ' The file opens through recent-file item 1, where reset4files has just put it.
+            file1TSM.PerformClick()
             Application.DoEvents()
         Else
             ' With no file to open, Alt+M opens the module menu instead.

@@ -247,7 +247,7 @@ Partial Public Class results
                 flag32 = True
 
                 For itemp = Len(fName) To 1 Step -1
-                    If Mid(fName, itemp, 1) = "\" Then
+                    If Mid(fName, itemp, 1) = "\" Or Mid(fName, itemp, 1) = "/" Then
                         fileLocation = CStr(leftx(fName, itemp))
                         Exit For
                     End If
@@ -476,7 +476,7 @@ LoadFile:
                 annotation = temp
 
 
-                ' fName is stripped up to each backslash in turn, e.g. c:\data\a.lp, then
+                ' fName is stripped up to each backslash or slash in turn, e.g. c:\data\a.lp, then
                 ' data\a.lp, then a.lp. It is then matched without regard to case against
                 ' filenames(1..number_of_files). With no match, filenumber is left as it was.
                 reset4files(fName)
@@ -485,7 +485,7 @@ LoadFile:
                     Dim name_minus_path As Object
                     name_minus_path = fName
                     Do
-                        itemp = InStr(CStr(name_minus_path), "\")
+                        itemp = Math.Max(InStr(CStr(name_minus_path), "\"), InStr(CStr(name_minus_path), "/"))
                         nameLength = Len(name_minus_path)
                         If itemp > 0 Then
                             name_minus_path = rightx(name_minus_path, nameLength - itemp)

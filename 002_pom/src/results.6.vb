@@ -7,11 +7,11 @@ Partial Public Class results
         Dim icount As Integer
 
         lenstr = Len(filename)
-        ' The scan runs backwards to find the last backslash. The folder is everything before it,
-        ' and it is written to the INI file only when it differs from fileLocation. A name with no
-        ' backslash returns Nothing.
+        ' The scan runs backwards to find the last backslash or slash. The folder is everything
+        ' before it, and it is written to the INI file only when it differs from fileLocation. A
+        ' name with neither returns Nothing.
         For icount = lenstr To 1 Step -1
-            If Mid(filename, icount, 1) = "\" Then
+            If Mid(filename, icount, 1) = "\" Or Mid(filename, icount, 1) = "/" Then
                 getfolder = DrawDeclIOV5.leftx(filename, icount - 1)
                 If getfolder = fileLocation Then
                     'No change was made

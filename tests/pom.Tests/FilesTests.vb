@@ -159,4 +159,101 @@ Public Class FilesTests
                    End Try
                End Sub)
     End Sub
+
+    ''' <summary>Types the name into Mono's file dialog and presses its Open button.</summary>
+    Private Shared Sub Answer(dialog As FileDialog, name As String)
+        Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)
+        CType(field("fileNameComboBox"), ComboBox).Text = name
+        CType(field("openSaveButton"), Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Sub NextAndPreviousStepThroughTheProblemsOfTheFolder()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   Dim dir = Path.Combine(folder, "steps")
+                   Directory.CreateDirectory(dir)
+                   NewProblem("Forecasting", "Time Series Analysis", 2)
+                   For Each n In {"a", "b", "c"}
+                       Enter({Asc(n)}, {1})
+                       fName = Path.Combine(dir, n & ".for")
+                       main.SaveTSM.PerformClick()
+                   Next
+                   Ui.Dialog = Sub(f) Answer(main.CMDialog1, Path.Combine(dir, "a.for"))
+                   main.OPENTSM.PerformClick()
+                   Assert.Equal(Of Object)({"a.for", 97.0, True}, {Path.GetFileName(fName), a(1, 1), main.NextFileTSB.Enabled})
+                   main.NextFileTSB.PerformClick()
+                   Assert.Equal(Of Object)({"b.for", 98.0}, {Path.GetFileName(fName), a(1, 1)})
+                   main.NextFileTSB.PerformClick()
+                   Assert.Equal("c.for", Path.GetFileName(fName))
+                   main.PreviousTSB.PerformClick()
+                   Assert.Equal(Of Object)({"b.for", 98.0}, {Path.GetFileName(fName), a(1, 1)})
+                   Assert.Empty(Ui.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub ALongPathIsShortenedInTheRecentFilesList()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   Dim dir = Path.Combine(folder, "a-rather-long-folder-name", "for-problems")
+                   Directory.CreateDirectory(dir)
+                   NewProblem("Forecasting", "Time Series Analysis", 2)
+                   fName = Path.Combine(dir, "longname.for")
+                   main.SaveTSM.PerformClick()
+                   main.handleFiles32(fName, -999)
+                   Assert.True(main.file1TSM.Available)
+                   Assert.Equal("&1 " & folder & "/.../longname.for", main.file1TSM.Text)   ' the folder is /tmp/pomFilesTests
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub AProblemGivenAtTheStartOpens()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   NewProblem("Forecasting", "Time Series Analysis", 3)
+                   Enter({4}, {5}, {6})
+                   fName = Path.Combine(folder, "start.for")
+                   main.SaveTSM.PerformClick()
+                   main.CLOSETSM.PerformClick()
+                   Try
+                       fileNameInput = """" & Path.Combine(folder, "start.for") & """"   ' as the splash leaves the command line
+                       GetType(Form).GetMethod("OnLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {EventArgs.Empty})
+                   Finally
+                       fileNameInput = ""
+                   End Try
+                   Assert.Equal(Of Object)({Path.Combine(folder, "start.for"), "FOR", 3, 6.0}, {fName, yext, nrows, a(3, 1)})
+                   Assert.Equal("6", CStr(dataform.Problem.Item(1, 3).Value))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub SavingOntoAReadOnlyFileOffersTheSaveDialog()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   NewProblem("Forecasting", "Time Series Analysis", 2)
+                   fName = Path.Combine(folder, "locked.for")
+                   main.SaveTSM.PerformClick()
+                   File.SetAttributes(fName, FileAttributes.ReadOnly)
+                   ' Should the message come back, the file is made writable so that the loop ends.
+                   Dim unlock As New Timer With {.Interval = 100}
+                   AddHandler unlock.Tick, Sub()
+                                               If Ui.Messages.Count > 0 Then File.SetAttributes(Path.Combine(folder, "locked.for"), FileAttributes.Normal)
+                                           End Sub
+                   unlock.Start()
+                   Dim offered As String = Nothing
+                   Ui.Dialog = Sub(f)
+                                   offered = f.Text
+                                   f.Close()
+                               End Sub
+                   Try
+                       main.SaveTSM.PerformClick()
+                   Finally
+                       unlock.Dispose()
+                   End Try
+                   Assert.Single(Ui.Messages)
+                   Assert.Contains("is a read only file", Ui.Messages(0))
+                   Assert.NotNull(offered)
+               End Sub)
+    End Sub
 End Class
