@@ -971,15 +971,11 @@ resubset1:
 
             Case "QUA"
         End Select
-        ' DEC submodel 3 uses the tree form, and this edition's MAT uses mrpKRM in place of the
-        ' grid.
+        ' DEC submodel 3 uses the tree form in place of the grid, and this edition's MAT shows
+        ' mrpKRM beside the grid for its two lot-size options.
         If yext = "DEC" And submodel = 3 Then
             frmDecTree.Show()
             Call frmDecTree.resetTree()
-        ElseIf (leftx(yext, 3) = "MAT" And Krajewski = True) Then
-            dataform.Hide()
-            mrpKRM.Show()
-            currentItem = method
         Else
             dataform.Text = "Data"
             ' The form is hidden and shown again maximized, with yrname(1) kept across. The
@@ -996,6 +992,7 @@ resubset1:
             dataHasBeenModified = False
             iStartEdit = True
         End If
+        If (leftx(yext, 3) = "MAT" And Krajewski = True) Then mrpKRM.Show() : currentItem = method
         'set window size, position and initialize spreadsheet and grid
         If yext = "MAT" And option3d11.Checked = True Then
             If Me.WindowState = FormWindowState.Maximized Then

@@ -25,10 +25,9 @@ Partial Module solvePOM
 
         ABPOMQM5.mrp_RowsPerTable = 6 'gross requir.,on hand, sch. rec, net req., pl.ord.rel.
 
-        If Krajewski Then mrpSolveKRM() : Exit Sub
-
         ' The six item columns, level to minimum quantity, come before the periods (a(i, j + 6)).
         mtrx2data = 6
+        If Krajewski Then mrpSolveKRM() : GoTo mrpTables
         ABPOMQM5.nPds = ncols - mtrx2data
 
         ndx12 = nrows
@@ -237,6 +236,7 @@ Partial Module solvePOM
 nxti:       Next i
 nxt1:   Next iitem
 
+mrpTables:
         iPd = ncols - mtrx2data
 
         ' Each table takes one header row plus six data rows.
@@ -261,9 +261,9 @@ nxt1:   Next iitem
         ssOutput1.Refresh()
 
         For iR = 0 To ssOutput1.RowCount - 1
-            If Krajewski Then mrpProblemRowLoadedKRM(iR)
+            If Eldavex Then mrpProblemRowLoadedKRM(iR)
             Dim romanLabel(CInt(mrp_RowsPerTable + 1)) As String
-            If Not Krajewski Then
+            If Not Eldavex Then
                 romanLabel(1) = "Gross REQ."
                 romanLabel(2) = "ON HAND "
                 romanLabel(3) = "SchdREC."
@@ -271,7 +271,7 @@ nxt1:   Next iitem
                 romanLabel(5) = "PlanREC"
                 romanLabel(6) = "ORD REL."
                 romanLabel(mrp_RowsPerTable + 1) = ""
-            ElseIf Krajewski Then
+            ElseIf Eldavex Then
                 romanLabel(1) = "Gross requirements"
                 romanLabel(3) = "Scheduled receipts"
                 romanLabel(2) = "Projected on-hand inventory"
@@ -279,7 +279,7 @@ nxt1:   Next iitem
                 romanLabel(6) = "Planned order releases"
             End If
 
-            If Not Krajewski Then
+            If Not Eldavex Then
                 ' Maps a grid row to a table and a table row. With 7 rows per table, grid row 9 is
                 ' table 2, data row 2, and row 0 of each table is its header.
                 pdn = iR \ (mrp_RowsPerTable + 1) + 1
@@ -288,7 +288,7 @@ nxt1:   Next iitem
                 Next j
 
                 nxtj = iR Mod (mrp_RowsPerTable + 1)
-            ElseIf Krajewski Then
+            ElseIf Eldavex Then
 
                 If iR <= method - 1 Then
                     sa2 = Chr(64 + iR + 1)
@@ -317,7 +317,7 @@ nxt1:   Next iitem
                 End If
             End If
             ' Swaps on hand and scheduled receipts, so receipts show on the second data row.
-            If Render Or Krajewski Then
+            If Render Or Eldavex Then
                 If nxtj = 2 Then
                     nxtj = 3
                 ElseIf nxtj = 3 Then
@@ -326,7 +326,7 @@ nxt1:   Next iitem
             End If
 
             If nxtj > 0 Then
-                If Krajewski Then
+                If Eldavex Then
                     If lowlevel(i) = 0 And nxtj > 1 Then
                         Exit Sub
 
@@ -348,25 +348,25 @@ nxt1:   Next iitem
                 ABPOMQM5.jStart = 2
                 If Render Then jStart = 1
                 For j = ABPOMQM5.jStart To ssOutput1.ColumnCount - 1
-                    If nxtj <> 2 Or Not Krajewski Then
+                    If nxtj <> 2 Or Not Eldavex Then
                         ' Grid column j shows period j - 1, so column 1 is period 0.
                         If xmrptab(pdn, nxtj, j - 1) <> 0 Then
                             ssOutput1.Item(j, iR).Value = hFrmt(CSng(xmrptab(pdn, nxtj, j - 1))) 'mrp table 1st 3 lines
                             'checking for missing:
-                            If nxtj = 3 And Krajewski Then
+                            If nxtj = 3 And Eldavex Then
                                 If xmrptab(pdn, 2, j - 2) >= xmrptab(pdn, 1, j - 1) + a(i, 6) Then
                                     ssRowCellForeColor(ssOutput1, iR, j, 255)
                                     plnorderEntered = True
                                 End If
 
                             End If
-                            If nxtj = 5 And Krajewski Then
+                            If nxtj = 5 And Eldavex Then
                                 If j - 2 < a(i, 2) Then
                                     ssRowCellForeColor(ssOutput1, iR, j, 255)
                                     plnorderEntered = True
                                 End If
                             End If
-                            If nxtj = 6 And Krajewski Then
+                            If nxtj = 6 And Eldavex Then
                                 If xmrptab(pdn, 5, j - 1) > 0 And j - 2 < a(i, 2) Then
                                     ssRowCellForeColor(ssOutput1, iR, j, 255)
                                     plnorderEntered = True
@@ -408,7 +408,7 @@ nxt1:   Next iitem
 
             Else
                 ssOutput1.Item(0, iR).Value = yrname(i) & " (" & Str(lowlevel(i)) & ")"
-                If Krajewski Then
+                If Eldavex Then
                     s1 = yrname(i)
                     ' Maps a leading capital letter to an index, so "A" gives 1.
                     hpd = Asc(yrname(i)) - 64

@@ -1,7 +1,7 @@
 Partial Module solvePOM
     ''' <summary>
-    ''' Builds MRP tables for all items in one pass, working level by level, then sizes and labels
-    ''' the output grid.
+    ''' Builds MRP tables for all items in one pass, working level by level; slvMRPout then writes
+    ''' them to the output grid.
     ''' </summary>
     Public Sub mrpSolveKRM()
         ' Modeled after mrpCalc, but does actions for all items at once
@@ -27,7 +27,9 @@ Partial Module solvePOM
         Dim output As DataGridView
         output = output1.Problem
 
-        nPds = ncols - p1    ' support two initial columns
+        ' The six item columns, level to minimum quantity, come before the periods.
+        p1 = 6
+        nPds = ncols - p1
         nsets = nrows
         issueCol = ncols + p1 + 1
 
@@ -305,23 +307,6 @@ Partial Module solvePOM
                 Exit For
             Next k
         Next itemLoop
-
-        lastCol = ncols - p1
-        mrprows = method + (nitems - method) * (mrp_RowsPerTable + 1) + 1
-
-        ssCreate(output, mrprows, lastCol + 2)
-
-        output.Columns(0).HeaderText = ycname(0)
-        For k = 1 To lastCol + 1
-            output.Columns(k).HeaderText = ycname(k + p1 - 1)
-        Next k
-
-        output.Columns(1).HeaderText = ""
-        ssSetGridSizes(output, 0.75, 0, 0)
-        output.Columns(0).Width *= 1.25
-
-        ssAllowInput(output, 0)
-        output.Refresh()
     End Sub
 
     Private Function NChooseK(ByVal N As Decimal, ByVal K As Decimal) As Decimal

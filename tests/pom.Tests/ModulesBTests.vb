@@ -214,6 +214,30 @@ Public Class ModulesBTests
     End Sub
 
     <Fact>
+    Sub MrpUnderBook5GivesTheBook1Plan()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   Dim options = pom.My.MyProject.Forms.mrpKRM
+                   Try
+                       booknumber = 5
+                       main.setAuthor()
+                       NewProblem("Material Requirements Planning", "", 2, 4)
+                       Assert.True(dataform.Visible And options.Visible)
+                       options.option11.Checked = False   ' both lot-size options off
+                       EnterFrom(0, {0, 1, 1, 0, 0, 0, 0, 0, 0, 10}, {1, 2, 2, 5, 0, 0, 0, 0, 0, 0})
+                       Solve()
+                       ' The same plan as book 1's above: release 10 in period 3, the part's 15 in period 1.
+                       Dim grid = output1.Problem
+                       Assert.Equal({"10", "15", "15"}, {CStr(grid.Item(4, 6).Value), CStr(grid.Item(4, 11).Value), CStr(grid.Item(2, 13).Value)})
+                   Finally
+                       options.Close()
+                       booknumber = 1
+                       main.setAuthor()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub BranchAndBoundFindsTheIntegerOptimum()
         Ui.Run(Sub()
                    NewProblem("Integer and Mixed Integer Programming", "", 2, 2)
