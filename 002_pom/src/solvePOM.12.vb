@@ -73,12 +73,14 @@ Partial Module solvePOM
                 ' a(5,1) is the service-time standard deviation. With lambda = 2, mu = 3 and a
                 ' deviation of 0 this gives 2/3, the constant-service value.
                 Wsum = (B * B * c * c + PerkinsMax * PerkinsMax) / (2 * (1 - PerkinsMax))
+                ABPOMQM5.probq(0) = 1 - PerkinsMax
             Case 4
                 s0 = 6
                 ABPOMQM5.efflam = B
                 t0 = CInt(DrawDeclIOV5.a(5, 1))
                 ' t0 = 1 reduces this to the M/M/1 formula.
                 Wsum = (B * B * (1 + t0)) / (2 * t0 * D * (D - B))
+                ABPOMQM5.probq(0) = 1 - PerkinsMax
             Case 5
                 inputServers = s
                 ReDim ABPOMQM5.qcost1(30), ABPOMQM5.qcost2(30), ABPOMQM5.qcost3(30)
@@ -345,8 +347,8 @@ Partial Module solvePOM
             For ii = 1 To ABPOMQM5.nupper
                 nc3 = nc3 + ABPOMQM5.probq(ii)
                 ' The probability table is cut at the first n whose Pn is under 0.0001 once more
-                ' than half the mass is covered. Models 3 and 4 leave probq at zero, so nothing is
-                ' cut for them.
+                ' than half the mass is covered. Models 3 and 4 set only P0, so nothing is cut for
+                ' them.
                 If (ABPOMQM5.probq(ii) < 0.0001 And nc3 > 0.5) Then ABPOMQM5.nupper = ii : Exit For
             Next ii
         End If

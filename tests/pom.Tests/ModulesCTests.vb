@@ -18,6 +18,17 @@ Public Class ModulesCTests
     End Sub
 
     <Fact>
+    Sub MG1ShowsTheIdleProbability()
+        Ui.Run(Sub()
+                   NewProblem("Waiting Lines", "M/G/1  (general service times)", 0)
+                   Enter({Nothing}, {4}, {5}, {1}, {0.1})
+                   Solve()
+                   Assert.Equal(".2", Beside("Probability (% of time) system is empty"))   ' 1 - 4/5
+                   Assert.Equal("2", Beside("Average number in the queue"))   ' (16·.01 + .64)/(2·.2)
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub CriticalPathIsTheLongestChain()
         Ui.Run(Sub()
                    dataform.cellhasbeenmodified = False   ' as the grid leaves it after an edit
