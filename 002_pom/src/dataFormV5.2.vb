@@ -171,30 +171,30 @@ Partial Public Class dataFormV5
 
                 End If
             Case "QUA"
-                ' In submodel 1 row 2 offers three significance levels and row 3 two, so a stored
-                ' 1 means ".01" in row 2 but ".05" in row 3.
+                ' In submodel 1 grid row 2 is ALPHA (codes 1, 2 for .05, .01) and row 3 BETA (codes
+                ' 1, 2, 3 for .10, .05, .01); their codes sit in data rows 3 and 4.
                 If submodel = 1 Then
                     If Problem.CurrentCell.RowIndex = 2 Then
                         ComboBox1.Items.Clear()
-                        ComboBox1.Items.Add(".01")
                         ComboBox1.Items.Add(".05")
-                        ComboBox1.Items.Add(".10")
+                        ComboBox1.Items.Add(".01")
 
 
                         iWasThere = True
 
-                        ComboBox1.SelectedIndex = a(line, col) - 1
+                        ComboBox1.SelectedIndex = a(line + 1, col) - 1
                     End If
 
                     If Problem.CurrentCell.RowIndex = 3 Then
                         ComboBox1.Items.Clear()
-                        ComboBox1.Items.Add(".05")
                         ComboBox1.Items.Add(".10")
+                        ComboBox1.Items.Add(".05")
+                        ComboBox1.Items.Add(".01")
 
 
                         iWasThere = True
 
-                        ComboBox1.SelectedIndex = a(line, col) - 1
+                        ComboBox1.SelectedIndex = a(line + 1, col) - 1
                     End If
 
                 End If

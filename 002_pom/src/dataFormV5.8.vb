@@ -162,7 +162,7 @@ Partial Public Class dataFormV5
         Dim ic As Object = Problem.CurrentCell.ColumnIndex
         Dim iend As Integer
         ' The row offset into a() depends on the model. LIN and MIX write to grid row minus one,
-        ' and LAY writes to grid row plus one. LAY stores the zero-based index, and the others
+        ' and LAY and QUA write to grid row plus one. LAY stores the zero-based index, and the others
         ' store index plus one. For example, picking the second item stores 1 for LAY and 2
         ' otherwise.
         Select Case yext
@@ -198,7 +198,7 @@ Partial Public Class dataFormV5
 
                 a(ir + 1, 0) = ComboBox1.SelectedIndex
             Case "QUA"
-                a(ir, ic) = ComboBox1.SelectedIndex + 1
+                a(ir + 1, ic) = ComboBox1.SelectedIndex + 1
         End Select
         Me.ComboBox1.Visible = False
         ' An index of -1 means no item was chosen, and the cell text is then left as it was.

@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class ModulesBTests
     ''' <summary>Picks item index of the cell's drop-down (signs: 0 is &lt;=, 1 is =, 2 is &gt;=).</summary>
-    Private Shared Sub Pick(row As Integer, col As Integer, index As Integer)
+    Friend Shared Sub Pick(row As Integer, col As Integer, index As Integer)
         dataform.Problem.CurrentCell = dataform.Problem.Item(col, row)
         dataform.ComboBox1.SelectedIndex = index
         dataform.comboboxChange(index)

@@ -70,6 +70,20 @@ Public Class ModulesCTests
     End Sub
 
     <Fact>
+    Sub AcceptanceSamplingPlanFollowsThePickedRisks()
+        Ui.Run(Sub()
+                   NewProblem("Quality Control", "Acceptance sampling", 0)
+                   Enter({0.02}, {0.08})
+                   ModulesBTests.Pick(2, 1, 1)   ' ALPHA .01
+                   ModulesBTests.Pick(3, 1, 1)   ' BETA .05
+                   Solve()
+                   Assert.Equal({".08", ".01", ".05"}, {Shown("LTPD", 1), Shown("ALPHA", 1), Shown("BETA", 1)})
+                   ' LTPD/AQL 4 lies between the c = 8 and c = 9 ratios (4.115, 3.803): n = 4.130/.02.
+                   Assert.Equal("207", Beside("Sample Size"))
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub MixedSystemMultipliesItsParallelStages()
         Ui.Run(Sub()
                    NewProblem("Reliability", "Mixed", 2, 2)
