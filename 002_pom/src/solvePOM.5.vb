@@ -44,6 +44,7 @@ Partial Module solvePOM
 180:    nact = nrows
         pnormal = 0
         projtime = 0
+        projvar = 0
         icoles = 11
         icolef = 12
         icolls = 13

@@ -29,6 +29,25 @@ Public Class ModulesCTests
     End Sub
 
     <Fact>
+    Sub CrashingShowsNoVarianceOfAnEarlierThreeTimeProblem()
+        Ui.Run(Sub()
+                   dataform.cellhasbeenmodified = False
+                   NewProblem("Project Management (PERT/CPM)", "Three Time Estimate", 2)
+                   Enter({Nothing, Nothing, 1, 2, 9, Nothing, Nothing, Nothing, Nothing, "-"},
+                         {Nothing, Nothing, 2, 5, 8, Nothing, Nothing, Nothing, Nothing, "A"})
+                   Solve()
+                   Assert.Equal("2.78", Shown("Project", 17))   ' (8/6)² + (6/6)²
+                   NewProblem("Project Management (PERT/CPM)", "Crashing", 2)
+                   Enter({Nothing, Nothing, Nothing, Nothing, Nothing, 3, 2, 10, 20, "-"},
+                         {Nothing, Nothing, Nothing, Nothing, Nothing, 4, 3, 10, 30, "A"})
+                   Solve()
+                   Assert.Equal("7", Shown("Project", 6))
+                   Assert.Null(Shown("Project", 16))
+                   Assert.Null(Shown("Project", 17))
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub CriticalPathIsTheLongestChain()
         Ui.Run(Sub()
                    dataform.cellhasbeenmodified = False   ' as the grid leaves it after an edit
