@@ -1219,7 +1219,7 @@ margout: ' this stuff goes simultaneously on both sides of the screen
                             grid(0, dr).Value = "Shortage cost, Cs"
                         Else
                             'This should be the other model which is not booknumber 2
-                            grid(0, dr).Value = "Marginal Loss, ML"
+                            grid(0, dr).Value = "Marginal Profit, MP"
                         End If
                         grid(1, dr).Value = ABPOMQM5.margProf
                         ABPOMQM5.ssRowCellForeColor(grid, dr, 1, ABPOMQM5.solClranswer2)
@@ -1230,7 +1230,7 @@ margout: ' this stuff goes simultaneously on both sides of the screen
                         If DrawDeclIOV5.booknumber = 2 Then
                             grid(0, dr).Value = "Overage cost, Co"
                         Else ' this is assuming this is the other model
-                            grid(0, dr).Value = "Marginal Profit, MP"
+                            grid(0, dr).Value = "Marginal Loss, ML"
                         End If
                         grid(1, dr).Value = ABPOMQM5.margLoss
                         ABPOMQM5.ssRowCellForeColor(grid, dr, 1, ABPOMQM5.solClranswer2)

@@ -24,6 +24,17 @@ Public Class ModulesBTests
     End Sub
 
     <Fact>
+    Sub SinglePeriodLabelsEachMarginOnItsValue()
+        Ui.Run(Sub()
+                   NewProblem("Inventory", "Single Period Inventory (Normal Distribution)", 0)
+                   Enter({10}, {6}, {1}, {100}, {20})
+                   Solve()
+                   Assert.Equal("4", Beside("Marginal Profit, MP", output1.Problem))   ' 10 - 6
+                   Assert.Equal("5", Beside("Marginal Loss, ML", output1.Problem))     ' 6 - 1
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub QuantityDiscountTakesTheCheapestPriceBreak()
         Ui.Run(Sub()
                    NewProblem("Inventory", "Quantity Discount Model", 3)
