@@ -234,6 +234,17 @@ Partial Public Class results
                 dataform.projmgtsetcol()
                 dataform.Problem.Columns(7).HeaderText = ycname(7)
                 dataform.Problem.Visible = True
+            Case "SIM"
+                ' Method 4 gives each trial a row below the totals row, where its random number
+                ' is typed as a percentage in column 1 (a(nrows + 1 + trial, 1)).
+                If method = 4 Then
+                    ReDim Preserve yrname(Math.Max(UBound(yrname), nrows + 1 + value1))
+                    For e = 1 To value1
+                        yrname(nrows + 1 + e) = "Random number " & e
+                    Next e
+                End If
+                dataform.Problem.RowCount = nrows + If(method = 4, 1 + value1, 0)
+                dataform.loadDataGrid()
         End Select
     End Sub
 

@@ -204,8 +204,9 @@ L1:
                         dsp(k, i).Value = hFrmt(a(m, k))
                     Next k
                     dsp(4, i).Value = "Expected"
-                'Average
+                'Average (yrname(nrows + 2) names method 4's first random number)
                 Case Is = nrows + 2
+                    dsp(0, i).Value = ""
                     dsp(7, i).Value = "Average"
                     dsp(8, i).Value = hFrmt(a(m, 8))
             End Select

@@ -126,6 +126,27 @@ Public Class ModulesCTests
     End Sub
 
     <Fact>
+    Sub SimulationDrawsFollowTypedRandomNumbers()
+        Ui.Run(Sub()
+                   Try
+                       booknumber = 2
+                       Main.setAuthor()
+                       NewProblem("Simulation", "", 2, 3)
+                       Enter({1, 1}, {2, 1})
+                       Main.Combo1.SelectedIndex = 3   ' User enters random numbers
+                       EnterFrom(3, {30}, {70}, {10})   ' below the totals row, one per trial
+                       Solve()
+                       ' Cumulative .5 and 1: 30 and 10 draw value 1, 70 draws value 2.
+                       Assert.Equal("2", Shown("Category 1", 6))
+                       Assert.Equal("1", Shown("Category 2", 6))
+                   Finally
+                       booknumber = 1
+                       Main.setAuthor()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub TimeStudyAddsTheAllowanceToTheNormalTime()
         Ui.Run(Sub()
                    NewProblem("Work Measurement", "Time Study", 2, 3)
