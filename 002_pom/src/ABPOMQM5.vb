@@ -2494,9 +2494,9 @@ WriteError:
 
     ''' <summary>
     ''' Same matching as getActiveChild. Returns Nothing when no child is active or its name is not
-    ''' listed.
+    ''' listed. p is an Object, as the global g passed in also holds lot sizing's parameter.
     ''' </summary>
-    Public Sub getActiveGrid(ByRef p As DataGridView)
+    Public Sub getActiveGrid(ByRef p As Object)
         If My.Forms.results.ActiveMdiChild Is Nothing Then
             p = Nothing
             Exit Sub
