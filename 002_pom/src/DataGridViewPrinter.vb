@@ -66,12 +66,24 @@ Public Class DataGridViewPrinter
     End Sub
 
     ''' <summary>
+    ''' Mono's printer graphics draw no text in a layout rectangle and put other text in points,
+    ''' where lines and images go in hundredths of an inch, so the page is drawn on a bitmap of
+    ''' twice the detail, which lands on the printer's page as on the preview's.
+    ''' </summary>
+    Private Shared Sub DocToPrint_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles DocToPrint.PrintPage
+        Dim page As New Bitmap(e.PageBounds.Width * 2, e.PageBounds.Height * 2)
+        Dim gr As Graphics = Graphics.FromImage(page)
+        gr.ScaleTransform(2, 2)
+        drawPage(gr, e)
+        e.Graphics.DrawImage(page, e.PageBounds)
+    End Sub
+
+    ''' <summary>
     ''' Grid sizes are in screen pixels and are drawn as hundredths of an inch, nearly the same
     ''' size on paper. A block (caption, column headers and a first row) that does not fit in what
     ''' is left of the page starts on the next one; a page always takes at least one row.
     ''' </summary>
-    Private Shared Sub DocToPrint_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles DocToPrint.PrintPage
-        Dim gr As Graphics = e.Graphics
+    Private Shared Sub drawPage(ByVal gr As Graphics, ByVal e As PrintPageEventArgs)
         Dim area As Rectangle = e.MarginBounds
         Dim rightAlign As New StringFormat With {.Alignment = StringAlignment.Far}
         pageNum += 1

@@ -3,15 +3,12 @@ Imports System.Drawing.Printing
 
 Public Class PrintGraphTests
     ''' <summary>
-    ''' File > Print, then Quick Print with the preview's controller on the program's document, so
-    ''' the pages are those the preview shows (Mono wants an installed printer for that: CI adds a
-    ''' CUPS PDF queue). Prntfrm fills its boxes on Activated, which Mono raises only under a
-    ''' window manager, so the test raises it as the window manager would.
+    ''' File > Print with Problem/Data ticked and portrait, then print(the dialog) and Done. Mono
+    ''' wants an installed printer for printing or previewing (CI adds a CUPS PDF queue). Prntfrm
+    ''' fills its boxes on Activated, which Mono raises only under a window manager, so the test
+    ''' raises it as the window manager would.
     ''' </summary>
-    Private Shared Function PrintedPages() As Integer
-        Dim doc = DataGridViewPrinter.DocToPrint
-        Dim preview As New PreviewPrintController
-        Dim pages As Integer = -1
+    Private Shared Sub PrintFromDialog(print As Action(Of prntfrm))
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                Dim f = Application.OpenForms.OfType(Of prntfrm).FirstOrDefault(Function(p) p.Visible)
@@ -21,19 +18,28 @@ Public Class PrintGraphTests
                                f.infoBtn1.PerformClick()
                                f.print_info1.Checked = True
                                f.layoutPortrait.Checked = True
-                               Dim old = doc.PrintController
-                               doc.PrintController = preview
                                Try
-                                   f.btnQuickprint.PerformClick()
-                                   pages = preview.GetPreviewPageInfo().Length
+                                   print(f)
                                Finally
-                                   doc.PrintController = old
                                    f.btnDone.PerformClick()
                                End Try
                            End Sub
         t.Start()
         pom.My.MyProject.Forms.results.PRINTTSM.PerformClick()
-        Return pages
+    End Sub
+
+    ''' <summary>Quick Print with the preview's controller on the program's document: the preview's pages.</summary>
+    Private Shared Function PreviewPages() As PreviewPageInfo()
+        Dim doc = DataGridViewPrinter.DocToPrint
+        Dim old = doc.PrintController
+        Dim preview As New PreviewPrintController
+        doc.PrintController = preview
+        Try
+            PrintFromDialog(Sub(f) f.btnQuickprint.PerformClick())
+        Finally
+            doc.PrintController = old
+        End Try
+        Return preview.GetPreviewPageInfo()
     End Function
 
     <Fact>
@@ -50,7 +56,44 @@ Public Class PrintGraphTests
                    For Each c As DataGridViewColumn In g.Columns
                        c.Width = 100
                    Next
-                   Assert.Equal(CInt(Math.Ceiling(rows / ((900 - top) \ g.Rows(1).Height))), PrintedPages())
+                   Assert.Equal(CInt(Math.Ceiling(rows / ((900 - top) \ g.Rows(1).Height))), PreviewPages().Length)
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Quick Print on the printer into a file: Mono's printer graphics write PostScript, which
+    ''' Ghostscript draws at 100 dots an inch, a dot a hundredth of an inch as on the preview's
+    ''' page. The dark dots of the preview (its text; lines are gray) are darkish there too, a
+    ''' little blurred and maybe a dot lower (PostScript measures from the foot of the page).
+    ''' </summary>
+    <Fact>
+    Sub PrintedResultsShowTheTextOfThePreview()
+        Ui.Run(Sub()
+                   NewProblem("Linear Programming", "", 3, 2)
+                   Enter({3, 5}, {1, 0, Nothing, 4}, {0, 2, Nothing, 12}, {3, 2, Nothing, 18})
+                   Solve()
+                   Dim preview = CType(PreviewPages()(0).Image, Bitmap)
+                   Dim ps = IO.Path.Combine(IO.Path.GetTempPath(), "lpresults.ps")
+                   With DataGridViewPrinter.DocToPrint.PrinterSettings
+                       .PrintToFile = True
+                       .PrintFileName = ps
+                       PrintFromDialog(Sub(f) f.btnQuickprint.PerformClick())
+                       .PrintToFile = False
+                   End With
+                   Diagnostics.Process.Start("gs", "-q -sDEVICE=png16m -r100 -o " & ps & ".png " & ps).WaitForExit()
+                   Using printed As New Bitmap(ps & ".png")
+                       Dim ink As Func(Of Color, Integer) = Function(c) 765 - c.R - c.G - c.B
+                       Dim inPreview = 0, inBoth = 0
+                       For x = 0 To printed.Width - 1
+                           For y = 0 To printed.Height - 2
+                               If ink(preview.GetPixel(x, y)) > 465 Then
+                                   inPreview += 1
+                                   If ink(printed.GetPixel(x, y)) > 315 Or ink(printed.GetPixel(x, y + 1)) > 315 Then inBoth += 1
+                               End If
+                           Next
+                       Next
+                       Assert.True(inBoth > 0.9 * inPreview, inBoth & " of " & inPreview & " dark dots")
+                   End Using
                End Sub)
     End Sub
 
