@@ -631,7 +631,7 @@ Public Class frmNormal
         gr = Nothing    ' this might help eliminate the problems associated with the scroll bars
         ' The new Graphics has no transform, so scaled must be False here. The previous graph ends
         ' with hPrint, which clears it. Anything drawn through CreateGraphics is lost when the
-        ' form repaints.
+        ' form repaints, so its Paint handler calls this again.
         gr = Me.CreateGraphics()
         gr.Clear(System.Drawing.Color.Bisque)
 
@@ -938,8 +938,9 @@ Public Class frmNormal
         Tail2.Text = "Two-tailed"
     End Sub
 
-    Private Sub instruction_panel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles instruction_panel.Paint
-
+    Private Sub instruction_panel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles instruction_panel.Paint, Me.Paint
+        ' The graph is drawn on the form only, so a repaint of the form draws it again.
+        If sender Is Me And command10.Text = "&Edit data" Then normalgraph()
     End Sub
 
     Private Sub tail1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tail1.CheckedChanged
@@ -967,7 +968,10 @@ Public Class frmNormal
     End Sub
 
     Private Function GetFormImage() As Bitmap
-
+        ' The menu is closed and the graph drawn again first, so neither the menu nor a blank is taken.
+        ContextMenuStrip1.Close()
+        Refresh()
+        Application.DoEvents()
         Dim g As Graphics = Me.CreateGraphics
         Dim bm As Bitmap = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height, g)
         Dim gctobm As Graphics = Graphics.FromImage(bm)
@@ -990,8 +994,11 @@ Public Class frmNormal
         Clipboard.SetDataObject(bm)
     End Sub
 
+    Dim printImage As Bitmap
     Private Sub PrintImageToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintTSM.Click
-        Dim PrintPreviewDialog1 As New System.Windows.Forms.PrintPreviewDialog
+        ' Taken before the preview lies over the window; Mono's own preview does not print.
+        printImage = GetFormImage()
+        Dim PrintPreviewDialog1 As New EnhancedPrintPreviewDialog
         'Set the size, in pixels, of the dialog box in which the preview is shown.
         PrintPreviewDialog1.Width = 900
         PrintPreviewDialog1.Height = 700
@@ -1005,7 +1012,7 @@ Public Class frmNormal
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim bm As Bitmap = GetFormImage()
+        Dim bm As Bitmap = printImage
         Dim X As Integer
         Dim Y As Integer
         Dim Width As Integer = Me.Width

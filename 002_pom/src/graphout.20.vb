@@ -35,6 +35,10 @@ Partial Public Class graphout
         End If
     End Sub
     Public Function GetFormImage() As Bitmap
+        ' The menu is closed and the graph drawn again first, so neither the menu nor a blank is taken.
+        ContextMenuStrip1.Close()
+        Refresh()
+        Application.DoEvents()
         Dim frm_g As Graphics = Me.CreateGraphics
         ' Creating the bitmap from the form's Graphics gives it the screen's resolution, so the
         ' copy is not rescaled.
@@ -60,16 +64,19 @@ Partial Public Class graphout
         printGraph()
 
     End Sub
+    Dim printImage As Bitmap
     Public Sub printGraph()
-        Dim dlgPrePview As New PrintPreviewDialog
+        ' Taken before the preview lies over the window; Mono's own preview does not print.
+        printImage = GetFormImage()
+        Dim dlgPrePview As New EnhancedPrintPreviewDialog
         dlgPrePview.Width = 900
         dlgPrePview.Height = 700
         dlgPrePview.Document = PrintDocument1
         dlgPrePview.ShowDialog()
     End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Create a duplicate image of the form
-        Dim bmp As Bitmap = GetFormImage()
+        ' the duplicate image of the form
+        Dim bmp As Bitmap = printImage
         Dim x, y As Integer
         Dim fwidth As Integer = Me.Width
         Dim fheight As Integer = Me.Height

@@ -32,17 +32,12 @@ Partial Public Class graphout
 	
 	Private Sub Form1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
 		' when the form is refreshed we need to redraw the graph
-		If Not startPaint Then Exit Sub
-		' startPaint gates painting, and iWasHere makes graphsetup run only on every other painted
-		' pass, so a repaint caused by drawing does not redraw again.
-		startPaint = False
-		If Not iWasHere Then
-			graphsetup()
-			iWasHere = True
-			' this is there so it doesn't get into an endless loop
-		Else
-			iWasHere = False
-		End If
+		' A repaint while drawing, or one only under a panel (as showing the panels in graphsetup
+		' causes), is not drawn again, so it doesn't get into an endless loop.
+		If iWasHere Or Controls.Cast(Of Control).Any(Function(c) c.Visible And c.Bounds.Contains(e.ClipRectangle)) Then Exit Sub
+		iWasHere = True
+		graphsetup()
+		iWasHere = False
 	End Sub
 	'draw "rectangle"
 	Private Sub hbar(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal barcolor As Long, ByVal barfill As Boolean, ByVal fillStyle As Integer)

@@ -97,6 +97,33 @@ Public Class PrintGraphTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A click on the window, after which Mono repaints it (Refresh here), a right click at the
+    ''' point, and Save as BMP from the menu, the file named in the save dialog: the dots of the
+    ''' colour in the picture saved (every fourth dot each way).
+    ''' </summary>
+    Private Shared Function SavedDots(f As Form, at As Point, saveItem As ToolStripItem, dialog As SaveFileDialog, colour As Color) As Integer
+        f.Refresh()
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0)})
+        Application.DoEvents()   ' the menu shows
+        dialog.FileName = IO.Path.Combine(IO.Path.GetTempPath(), f.Name & ".bmp")
+        IO.File.Delete(dialog.FileName)   ' else the dialog asks to replace it
+        Ui.Dialog = Sub(d) CType(d.AcceptButton, Button).PerformClick()
+        saveItem.PerformClick()
+        Using bmp As New Bitmap(dialog.FileName)
+            Return Dots(bmp, colour)
+        End Using
+    End Function
+
+    Private Shared Function Dots(bmp As Bitmap, colour As Color) As Integer
+        For x = 0 To bmp.Width - 1 Step 4
+            For y = 0 To bmp.Height - 1 Step 4
+                If bmp.GetPixel(x, y).ToArgb() = colour.ToArgb() Then Dots += 1
+            Next
+        Next
+    End Function
+
+    ''' <summary>The menu opens over the feasible region (cyan), which the picture keeps whole.</summary>
     <Fact>
     Sub SavedGraphImageShowsTheFeasibleRegion()
         Ui.Run(Sub()
@@ -104,19 +131,31 @@ Public Class PrintGraphTests
                    Enter({3, 5}, {1, 0, Nothing, 4}, {0, 2, Nothing, 12}, {3, 2, Nothing, 18})
                    Solve()
                    pom.My.MyProject.Forms.results.WINDOW7TSM.PerformClick()
-                   Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "lpgraph.bmp")
-                   ' What Save as BMP writes: the window's client area copied from the screen.
-                   pom.My.MyProject.Forms.graphout.GetFormImage().Save(file, Imaging.ImageFormat.Bmp)
-                   Using bmp As New Bitmap(file)
-                       Dim cyan = 0
-                       For x = 0 To bmp.Width - 1 Step 4
-                           For y = 0 To bmp.Height - 1 Step 4
-                               If bmp.GetPixel(x, y).ToArgb() = Color.Cyan.ToArgb() Then cyan += 1
-                           Next
-                       Next
-                       Assert.True(cyan > 1000, cyan & " cyan pixels of the feasible region")
-                   End Using
+                   Dim g = pom.My.MyProject.Forms.graphout
+                   Dim cyan = Dots(g.GetFormImage(), Color.Cyan)
+                   Assert.True(cyan > 1000, cyan & " cyan dots of the feasible region")
+                   Assert.Equal(cyan, SavedDots(g, New Point(300, 300), g.SaveAsBMP, g.SaveFileDialog1, Color.Cyan))
                    pom.My.MyProject.Forms.results.EDITDATAtsm.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Mean 100, deviation 15, cutoff 129.4 (z = 1.96): the curve is filled green left of the
+    ''' cutoff; the menu opens at the window's corner.
+    ''' </summary>
+    <Fact>
+    Sub SavedNormalPictureShowsTheCurve()
+        Ui.Run(Sub()
+                   pom.My.MyProject.Forms.results.NORMALDISTRIBUTIONtsm.PerformClick()
+                   Dim n = pom.My.MyProject.Forms.frmNormal
+                   n.text10.Text = "100" : n.text11.Text = "15"
+                   n.Compute0.Checked = True : n.tail1.Checked = True : n.text14.Text = "129.4"
+                   n.command10.PerformClick()
+                   Dim green = Color.FromArgb(153, 255, 153)
+                   Dim drawn = Dots(CType(GetType(frmNormal).GetMethod("GetFormImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(n, Nothing), Bitmap), green)
+                   Assert.True(drawn > 1000, drawn & " green dots under the curve")
+                   Assert.Equal(drawn, SavedDots(n, Point.Empty, n.SaveAsBMP, n.SaveFileDialog1, green))
+                   n.Command11.PerformClick()
                End Sub)
     End Sub
 
