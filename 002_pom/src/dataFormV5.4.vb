@@ -338,9 +338,12 @@ checkchar:
         End If
     End Sub
     Private Sub Problem_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Problem.VisibleChanged
-        ' Each time the grid is shown, every row is reloaded from the model.
+        ' Each time the grid is shown, every row is reloaded from the model. The reload is no edit,
+        ' so the modified flag stays as it was.
         If Problem.Visible Then
+            Dim modified As Boolean = dataHasBeenModified
             loadDataGrid()
+            dataHasBeenModified = modified
         End If
     End Sub
     ''' <summary>

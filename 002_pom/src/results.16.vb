@@ -616,14 +616,12 @@ Partial Public Class results
                     solutionNote.Width = Frames7.Width - 10
 
                 End If
-                ' After a full solve with dropWindow on, Alt and then S are sent as keystrokes.
-                ' They go to whichever window has focus at that moment.
+                ' After a full solve with dropWindow on, the SOLUTIONS menu drops down.
                 If stepwaspushed = False Then
                     If dropWindow = True Then
                         If yext <> "DEC" Or submodel <> 3 Then
                             If Me.WINDOWtsm.Enabled = True Then
-                                SendKeys.Send("%")
-                                SendKeys.Send("S")
+                                WINDOWtsm.ShowDropDown()
                             End If
                         End If
                     End If

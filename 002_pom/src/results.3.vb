@@ -486,8 +486,8 @@ Start:
             file1TSM.PerformClick()
             Application.DoEvents()
         Else
-            ' With no file to open, Alt+M opens the module menu instead.
-            SendKeys.Send("%m") 'main menu of module load. no father
+            ' With no file to open, the module menu drops down instead, once the window shows.
+            BeginInvoke(New MethodInvoker(AddressOf MODULEtsm.ShowDropDown)) 'main menu of module load. no father
         End If
 
 NOMODULEtoLOAD:

@@ -44,8 +44,8 @@ Partial Public Class results
         quickmod = False
         If UCase(leftx(mName, 7)) = "DISPLAY" Then
             HandleMenu(mName)
-            ' Alt+M reopens the menu after a display change.
-            SendKeys.Send("%M")
+            ' The MODULE menu reopens after a display change, once the click has closed it.
+            BeginInvoke(New MethodInvoker(AddressOf MODULEtsm.ShowDropDown))
             GoTo endClick
         End If
         handleFiles32("", mode)
@@ -77,10 +77,10 @@ Partial Public Class results
             End If
         Next
 
-        ' Alt+F opens the File menu unless quickmod was set during the switch; a set flag is
+        ' The File menu drops down unless quickmod was set during the switch; a set flag is
         ' cleared for the next click.
         If Not quickmod Then
-            SendKeys.Send("%f")
+            FileTSM.ShowDropDown()
         Else
             quickmod = False
         End If

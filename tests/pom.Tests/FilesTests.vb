@@ -208,7 +208,7 @@ Public Class FilesTests
     End Sub
 
     <Fact>
-    Sub AProblemGivenAtTheStartOpens()
+    Sub AProblemGivenAtTheStartOpensUnmodified()
         Ui.Run(Sub()
                    Dim main = pom.My.MyProject.Forms.results
                    NewProblem("Forecasting", "Time Series Analysis", 3)
@@ -218,12 +218,16 @@ Public Class FilesTests
                    main.CLOSETSM.PerformClick()
                    Try
                        fileNameInput = """" & Path.Combine(folder, "start.for") & """"   ' as the splash leaves the command line
-                       GetType(Form).GetMethod("OnLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {EventArgs.Empty})
+                       ' Load and then VisibleChanged, as the window's first Show raises them at a start.
+                       For Each handler In {"OnLoad", "OnVisibleChanged"}
+                           GetType(Form).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {EventArgs.Empty})
+                       Next
                    Finally
                        fileNameInput = ""
                    End Try
                    Assert.Equal(Of Object)({Path.Combine(folder, "start.for"), "FOR", 3, 6.0}, {fName, yext, nrows, a(3, 1)})
                    Assert.Equal("6", CStr(dataform.Problem.Item(1, 3).Value))
+                   Assert.False(dataHasBeenModified)
                End Sub)
     End Sub
 

@@ -11,4 +11,25 @@ Public Class ForecastingTests
                    Assert.Equal("9", Shown("MSE", 1))
                End Sub)
     End Sub
+
+    <Fact>
+    Sub SolvingAndSwitchingModuleOpenTheirMenusAndTypeNothing()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   NewProblem("Forecasting", "Time Series Analysis", 3)
+                   Enter({10}, {12}, {14})
+                   dataHasBeenModified = False   ' as after a save
+                   Dim cells = Function() String.Join("|", dataform.Problem.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).Select(Function(c) CStr(c.Value)))
+                   Dim before = cells()
+                   Solve()
+                   Application.DoEvents()
+                   Assert.True(main.WINDOWtsm.DropDown.Visible)   ' SOLUTIONS
+                   MenuItem(main.MODULEtsm, "Inventory").PerformClick()
+                   Application.DoEvents()
+                   Assert.True(main.FileTSM.DropDown.Visible)
+                   main.FileTSM.HideDropDown()
+                   Assert.Equal(before, cells())
+                   Assert.False(dataHasBeenModified)
+               End Sub)
+    End Sub
 End Class
