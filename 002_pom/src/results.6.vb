@@ -19,8 +19,8 @@ Partial Public Class results
                     fileLocation = getfolder
                     Dim sec As String = "File Location"
                     INIputstring(sec, "Data Directory", fileLocation)
-                    set_nextFile()
                 End If
+                set_nextFile()
                 Return getfolder
             End If
         Next icount

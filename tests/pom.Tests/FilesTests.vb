@@ -193,6 +193,25 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Sub NextFollowsProblemsSavedAsIntoANewFolder()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   Dim dir = Path.Combine(folder, "savedas")
+                   Directory.CreateDirectory(dir)
+                   NewProblem("Forecasting", "Time Series Analysis", 2)
+                   For Each n In {"a.for", "b.for"}
+                       Ui.Dialog = Sub(f) Answer(main.SaveFileDialog1, Path.Combine(dir, n))
+                       main.SAVEASTSM.PerformClick()
+                   Next
+                   main.CLOSETSM.PerformClick()
+                   Ui.Dialog = Sub(f) Answer(main.CMDialog1, Path.Combine(dir, "a.for"))
+                   main.OPENTSM.PerformClick()
+                   main.NextFileTSB.PerformClick()
+                   Assert.Equal(Path.Combine(dir, "b.for"), fName)
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub ALongPathIsShortenedInTheRecentFilesList()
         Ui.Run(Sub()
                    Dim main = pom.My.MyProject.Forms.results
