@@ -102,7 +102,7 @@ Partial Public Class results
 
                 If filenumber <= number_of_files Then
                     fName = pathname(CurDir()) & LCase(filenames(filenumber))
-                    fName = pathname(fileLocation) & LCase(filenames(filenumber))
+                    fName = pathname(fileLocation) & filenames(filenumber)
                     ' Each button is enabled only when a neighbour exists, and its tooltip names
                     ' that file. For example, at 3 of 5, Next loads 4 and Previous loads 2.
                     If filenumber + 1 <= number_of_files Then
@@ -132,7 +132,7 @@ Partial Public Class results
 
                 If filenumber >= 1 Then
                     fName = pathname(CurDir()) & LCase(filenames(filenumber))
-                    fName = pathname(fileLocation) & LCase(filenames(filenumber))
+                    fName = pathname(fileLocation) & filenames(filenumber)
                     If filenumber + 1 <= number_of_files Then
                         NextFileTSB.Enabled = True
                         NextFileTSB.ToolTipText = "Load " & filenames(filenumber + 1)

@@ -212,6 +212,25 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Sub NextOntoACapitalisedNameSavesThatFile()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   Dim dir = Path.Combine(folder, "cases")
+                   Directory.CreateDirectory(dir)
+                   NewProblem("Forecasting", "Time Series Analysis", 2)
+                   For Each n In {"a.for", "Beta.for"}
+                       fName = Path.Combine(dir, n)
+                       main.SaveTSM.PerformClick()
+                   Next
+                   Ui.Dialog = Sub(f) Answer(main.CMDialog1, Path.Combine(dir, "a.for"))
+                   main.OPENTSM.PerformClick()
+                   main.NextFileTSB.PerformClick()
+                   main.SaveTSM.PerformClick()
+                   Assert.Equal({"Beta.for", "a.for"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub ALongPathIsShortenedInTheRecentFilesList()
         Ui.Run(Sub()
                    Dim main = pom.My.MyProject.Forms.results
