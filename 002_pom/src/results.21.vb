@@ -381,6 +381,7 @@ ioerror:
     Private Sub scrollTexts1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles scrollTexts1.ValueChanged
         If iStartEdit = True Then
             value1 = scrollTexts1.Value
+            If Yext = "SIM" And method = 4 Then Combo1Click()
         End If
         ' With Yext "FOR", submodel 1 and method 2, the grid is reloaded on every change of the
         ' spinner.

@@ -147,6 +147,27 @@ Public Class ModulesCTests
     End Sub
 
     <Fact>
+    Sub SimulationTrialsRaisedAfterTypedRandomNumbersGetTheirRows()
+        Ui.Run(Sub()
+                   Try
+                       booknumber = 2
+                       Main.setAuthor()
+                       NewProblem("Simulation", "", 2, 2)
+                       Enter({1, 1}, {2, 1})
+                       Main.Combo1.SelectedIndex = 3   ' User enters random numbers
+                       Main.scrollTexts1.Value = 3
+                       EnterFrom(3, {70}, {70}, {10})
+                       Solve()
+                       Assert.Equal("1", Shown("Category 1", 6))
+                       Assert.Equal("2", Shown("Category 2", 6))
+                   Finally
+                       booknumber = 1
+                       Main.setAuthor()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub TimeStudyAddsTheAllowanceToTheNormalTime()
         Ui.Run(Sub()
                    NewProblem("Work Measurement", "Time Study", 2, 3)
