@@ -1237,12 +1237,12 @@ margout: ' this stuff goes simultaneously on both sides of the screen
                     End If
                 Case 6
                     If DrawDeclIOV5.booknumber = 2 Then
-                        grid(0, dr).Value = "Service Level, Cs/(Cs-Co)"
+                        grid(0, dr).Value = "Service Level, Cs/(Cs+Co)"
                     Else  'assume the other model
                         grid(0, dr).Value = "Probability Cutoff, ML/(ML+MP)"
                     End If
 
-                    grid(1, dr).Value = ABPOMQM5.margCutoff
+                    grid(1, dr).Value = If(DrawDeclIOV5.booknumber = 2, 1 - ABPOMQM5.margCutoff, ABPOMQM5.margCutoff)
                     ABPOMQM5.ssRowCellForeColor(grid, dr, 1, ABPOMQM5.solClranswer2)
                 Case 7
                 Case Is >= 8

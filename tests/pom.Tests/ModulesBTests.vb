@@ -35,6 +35,23 @@ Public Class ModulesBTests
     End Sub
 
     <Fact>
+    Sub SinglePeriodUnderBook2ShowsTheServiceLevel()
+        Ui.Run(Sub()
+                   Try
+                       booknumber = 2
+                       pom.My.MyProject.Forms.results.setAuthor()
+                       NewProblem("Inventory", "Single Period Inventory (Normal Distribution)", 0)
+                       Enter({20}, {8}, {3}, {100}, {20})
+                       Solve()
+                       Assert.Equal(0.706, CDbl(Beside("Service Level, Cs/(Cs+Co)", output1.Problem)), 3)   ' Cs 12, Co 5: 12/17
+                   Finally
+                       booknumber = 1
+                       pom.My.MyProject.Forms.results.setAuthor()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub QuantityDiscountTakesTheCheapestPriceBreak()
         Ui.Run(Sub()
                    NewProblem("Inventory", "Quantity Discount Model", 3)
