@@ -1195,8 +1195,8 @@ kanout:
             End If
             GoTo nextrow
 
-' Here i equals dr. Rows 0–2 copy the input grid, and row 6 shows the cutoff. From row 8, submodel
-' 10 lists data row i − 3.
+' Here i equals dr. Rows 0–2 copy the input grid, and row 6 shows the cutoff (under book 2
+' the service level). From row 8, submodel 10 lists data row i − 3.
 margout: ' this stuff goes simultaneously on both sides of the screen
             i = dr
             Select Case i
