@@ -81,6 +81,11 @@ Public Class frmDecTree
         Me.MdiParent = results
     End Sub
 
+    Private Sub frmDecTree_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+        ' The tree is drawn on the form only, so a repaint of the form draws it again.
+        drawGraph(currentPrintValue)
+    End Sub
+
     Private Sub frmDecTree_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         hScale(0)
         If minmaxtog = 1 Then
@@ -1072,7 +1077,10 @@ Public Class frmDecTree
     ''' Graphics while its HDC is held.
     ''' </summary>
     Private Function GetFormImage() As Bitmap
-
+        ' The menu is closed and the tree drawn again first, so neither the menu nor a blank is taken.
+        ContextMenuStrip1.Close()
+        Refresh()
+        Application.DoEvents()
         Dim gFrmImage As Graphics = Me.CreateGraphics()
         Dim bmpFrmImage As New Bitmap(Me.ClientSize.Width, _
             Me.ClientSize.Height, gFrmImage)
@@ -1094,8 +1102,11 @@ Public Class frmDecTree
         Clipboard.SetDataObject(img)
     End Sub
 
+    Dim printImage As Bitmap
     Private Sub PrintImageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Print.Click
-        Dim previewDialog As New PrintPreviewDialog()
+        ' Taken before the preview lies over the window; Mono's own preview does not print.
+        printImage = GetFormImage()
+        Dim previewDialog As New EnhancedPrintPreviewDialog()
         previewDialog.Width = 700
         previewDialog.Height = 600
         previewDialog.Document = PrintDocument1
@@ -1107,7 +1118,7 @@ Public Class frmDecTree
     ''' form width 602 give moveToX 124.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim img As Bitmap = GetFormImage()
+        Dim img As Bitmap = printImage
         Dim formWidth, formHeight, moveToX, moveToY As Int32
 
         formWidth = Me.Width

@@ -160,6 +160,24 @@ Public Class PrintGraphTests
     End Sub
 
     ''' <summary>
+    ''' A root decision between two branches, the second worth 10, solved: the values and the
+    ''' chosen branch are blue; the menu opens at the window's corner.
+    ''' </summary>
+    <Fact>
+    Sub SavedTreePictureShowsTheTree()
+        Ui.Run(Sub()
+                   NewProblem("Decision Analysis", "Decision Trees", 0)
+                   Dim t = pom.My.MyProject.Forms.frmDecTree
+                   t.scrollNumToAdd.Value = 2 : t.cmdAddBranches.PerformClick()
+                   t.scrollNode.Value = 3 : t.txtProfit.Text = "10"
+                   Solve()
+                   Dim blue = SavedDots(t, Point.Empty, t.SaveAsBMP, t.SaveFileDialog1, Color.Blue)
+                   Assert.True(blue > 10, blue & " blue dots of the values and the chosen branch")
+                   pom.My.MyProject.Forms.results.EditDecTreeTSM.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Build (cost 10) leads to an event: 100 with probability 0.6, -40 with 0.4, so 44 - 10 = 34;
     ''' Wait, switched to a decision node, is worth 20. The root takes the larger, 34.
     ''' </summary>
