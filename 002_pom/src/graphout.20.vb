@@ -35,8 +35,12 @@ Partial Public Class graphout
         End If
     End Sub
     Public Function GetFormImage() As Bitmap
-        ' The menu is closed and the graph drawn again first, so neither the menu nor a blank is taken.
+        ' The menu is closed and the graph brought to the front and drawn again first, so neither
+        ' the menu, another window nor a blank is taken. Mono raises a window only when its place
+        ' among the windows changes, and the graph may be first in the list yet under the others.
         ContextMenuStrip1.Close()
+        SendToBack()
+        BringToFront()
         Refresh()
         Application.DoEvents()
         Dim frm_g As Graphics = Me.CreateGraphics

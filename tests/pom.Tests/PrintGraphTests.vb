@@ -140,6 +140,31 @@ Public Class PrintGraphTests
     End Sub
 
     ''' <summary>
+    ''' An LP graph, then the breakeven graph (400 units), over whose corner the results window
+    ''' stays: the saved picture is the graph's own, as with the results window hidden.
+    ''' </summary>
+    <Fact>
+    Sub SavedGraphImageUnderTheResultsWindowIsTheGraphsOwn()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   NewProblem("Linear Programming", "", 3, 2)
+                   Enter({3, 5}, {1, 0, Nothing, 4}, {0, 2, Nothing, 12}, {3, 2, Nothing, 18})
+                   Solve()
+                   main.WINDOW7TSM.PerformClick()
+                   main.EDITDATAtsm.PerformClick()
+                   NewProblem("Breakeven Analysis", "Breakeven Analysis (Cost vs. Revenue)", 3)
+                   EnterFrom(0, {Nothing, 3600}, {Nothing, 7}, {Nothing, Nothing, 16})
+                   Solve()
+                   main.WINDOW7TSM.PerformClick()
+                   Dim g = pom.My.MyProject.Forms.graphout
+                   Dim saved = SavedDots(g, New Point(900, 300), g.SaveAsBMP, g.SaveFileDialog1, Color.Bisque)
+                   output1.Hide()
+                   Assert.Equal(Dots(g.GetFormImage(), Color.Bisque), saved)
+                   main.EDITDATAtsm.PerformClick()
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Mean 100, deviation 15, cutoff 129.4 (z = 1.96): the curve is filled green left of the
     ''' cutoff; the menu opens at the window's corner.
     ''' </summary>
