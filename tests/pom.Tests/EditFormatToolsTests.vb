@@ -90,6 +90,26 @@ Public Class EditFormatToolsTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Size 16 from the toolbar: the active grid's cells take it, and a cell's text is drawn
+    ''' (dark dots inside the cell on the grid's picture). Size 10 is put back for the other tests.
+    ''' </summary>
+    <Fact>
+    Sub AFontSizeFromTheToolbarShowsInTheGridsCells()
+        Ui.Run(Sub()
+                   NewProblem("Transportation", "", 2, 2)
+                   main.TSCBfontSize.SelectedItem = "16"
+                   Dim g = dataform.Problem
+                   Dim size = g.Item(1, 1).InheritedStyle.Font.Size
+                   Dim cell = g.GetCellDisplayRectangle(1, 1, False)
+                   Dim bmp As New Drawing.Bitmap(g.Width, g.Height)
+                   g.DrawToBitmap(bmp, g.ClientRectangle)
+                   main.TSCBfontSize.SelectedItem = "10"
+                   Assert.Equal(16.0F, size)
+                   Assert.True(Enumerable.Range(cell.X, cell.Width - 1).Any(Function(x) Enumerable.Range(cell.Y, cell.Height - 1).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)), "no text drawn in " & cell.ToString())
+               End Sub)
+    End Sub
+
     Private Shared Function Field(f As frmNormal, name As String) As Object
         Return GetType(frmNormal).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
     End Function
