@@ -111,7 +111,9 @@ Public Class DataGridViewPrinter
                 c += 1
             Loop
             Dim titleFont As New Font(g.Font, FontStyle.Bold)
-            Dim headerHeight As Integer = IIf(g.ColumnHeadersVisible, g.ColumnHeadersHeight, 0)
+            ' A header of two lines, as transportation's cost under "Optimal cost =", is as high as
+            ' its text.
+            Dim headerHeight As Integer = IIf(g.ColumnHeadersVisible, Math.Max(g.ColumnHeadersHeight, band.Max(Function(col) gr.MeasureString(col.HeaderText, col.HeaderCell.InheritedStyle.Font).Height)), 0)
             Dim firstRowHeight As Integer = IIf(rowIdx < g.RowCount, g.Rows(rowIdx).Height, 0)
             If y > area.Top And y + titleFont.Height + headerHeight + firstRowHeight > area.Bottom Then
                 e.HasMorePages = True

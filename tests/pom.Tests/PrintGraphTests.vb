@@ -61,6 +61,26 @@ Public Class PrintGraphTests
     End Sub
 
     ''' <summary>
+    ''' Transportation's first header is "Optimal cost =" over the cost: on the preview's page,
+    ''' the rows of that header cell (its colour at the column's right end) hold two lines of text
+    ''' (runs of rows with dark dots in the column).
+    ''' </summary>
+    <Fact>
+    Sub PrintedTransportationHeaderHoldsTheCost()
+        Ui.Run(Sub()
+                   NewProblem("Transportation", "", 2, 3)
+                   EnterFrom(1, {2, 3, 1, 20}, {5, 4, 8, 30}, {10, 25, 15})
+                   Solve()
+                   Dim page = CType(PreviewPages()(0).Image, Bitmap)
+                   Dim x0 = DataGridViewPrinter.DocToPrint.DefaultPageSettings.Margins.Left
+                   Dim x1 = x0 + output1.Problem.Columns(0).Width - 2
+                   Dim back = output1.Problem.Columns(0).HeaderCell.InheritedStyle.BackColor.ToArgb()
+                   Dim inked = Enumerable.Range(0, page.Height).Where(Function(y) page.GetPixel(x1, y).ToArgb() = back AndAlso Enumerable.Range(x0, x1 - x0).Any(Function(x) page.GetPixel(x, y).GetBrightness() < 0.3)).ToList()
+                   Assert.Equal(2, inked.Where(Function(y) Not inked.Contains(y - 1)).Count())
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Quick Print on the printer into a file: Mono's printer graphics write PostScript, which
     ''' Ghostscript draws at 100 dots an inch, a dot a hundredth of an inch as on the preview's
     ''' page. The dark dots of the preview (its text; lines are gray) are darkish there too, a
