@@ -1969,6 +1969,17 @@ OwnPredecessor:
     End Function
 
     ''' <summary>
+    ''' Hands a grid's font to its cells and makes its rows high enough for it, as a grid's
+    ''' FontChanged asks: Mono's grid does neither, and draws no text in a row lower than the font.
+    ''' </summary>
+    Public Sub ssFontToCells(grid As DataGridView)
+        grid.DefaultCellStyle.Font = grid.Font
+        grid.RowTemplate.Height = grid.Font.Height + 4
+        For Each r As DataGridViewRow In grid.Rows
+            r.Height = grid.RowTemplate.Height
+        Next
+    End Sub
+    ''' <summary>
     ''' Sizes a grid and its window from the table font. Column width is 9 × font size, times
     ''' zintype when positive, so font 10 with zintype 0.8 gives 72. Column 0 gets 2 widths, or
     ''' col0mult widths when col0mult is not 0. A negative zintype skips the final width and window

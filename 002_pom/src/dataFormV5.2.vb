@@ -16,13 +16,7 @@ Partial Public Class dataFormV5
     'false means that we are prevening the focus leaving event from taking place (reentering the same cell).
 
     Private Sub Problem_FontChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Problem.FontChanged
-        ' Mono's grid hands its font neither to its cells nor to its rows' height, and draws no
-        ' text in a row lower than the font.
-        Problem.DefaultCellStyle.Font = Problem.Font
-        Problem.RowTemplate.Height = Problem.Font.Height + 4
-        For Each r As DataGridViewRow In Problem.Rows
-            r.Height = Problem.RowTemplate.Height
-        Next
+        ssFontToCells(Problem)
     End Sub
     Private Sub Problem_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles Problem.CellBeginEdit
         cellhasbeenmodified = False

@@ -159,13 +159,7 @@ Public Class outputWindow
         End If
     End Sub
     Private Sub Problem_FontChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Problem.FontChanged
-        ' Mono's grid hands its font neither to its cells nor to its rows' height, and draws no
-        ' text in a row lower than the font.
-        Problem.DefaultCellStyle.Font = Problem.Font
-        Problem.RowTemplate.Height = Problem.Font.Height + 4
-        For Each r As DataGridViewRow In Problem.Rows
-            r.Height = Problem.RowTemplate.Height
-        Next
+        ssFontToCells(Problem)
     End Sub
     Private Sub Problem_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Problem.CellDoubleClick
         sender.CurrentCell = Nothing
