@@ -616,12 +616,13 @@ Partial Public Class results
                     solutionNote.Width = Frames7.Width - 10
 
                 End If
-                ' After a full solve with dropWindow on, the SOLUTIONS menu drops down.
+                ' After a full solve with dropWindow on, the SOLUTIONS menu drops down once the
+                ' solve's windows have settled.
                 If stepwaspushed = False Then
                     If dropWindow = True Then
                         If yext <> "DEC" Or submodel <> 3 Then
                             If Me.WINDOWtsm.Enabled = True Then
-                                WINDOWtsm.ShowDropDown()
+                                BeginInvoke(New MethodInvoker(AddressOf WINDOWtsm.ShowDropDown))
                             End If
                         End If
                     End If

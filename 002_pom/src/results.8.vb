@@ -77,10 +77,10 @@ Partial Public Class results
             End If
         Next
 
-        ' The File menu drops down unless quickmod was set during the switch; a set flag is
-        ' cleared for the next click.
+        ' The File menu drops down once the click is done, unless quickmod was set during the
+        ' switch; a set flag is cleared for the next click.
         If Not quickmod Then
-            FileTSM.ShowDropDown()
+            BeginInvoke(New MethodInvoker(AddressOf FileTSM.ShowDropDown))
         Else
             quickmod = False
         End If

@@ -21,13 +21,23 @@ Public Class ForecastingTests
                    dataHasBeenModified = False   ' as after a save
                    Dim cells = Function() String.Join("|", dataform.Problem.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).Select(Function(c) CStr(c.Value)))
                    Dim before = cells()
-                   Solve()
-                   Application.DoEvents()
-                   Assert.True(main.WINDOWtsm.DropDown.Visible)   ' SOLUTIONS
-                   MenuItem(main.MODULEtsm, "Inventory").PerformClick()
-                   Application.DoEvents()
-                   Assert.True(main.FileTSM.DropDown.Visible)
-                   main.FileTSM.HideDropDown()
+                   ' A menu that drops down may be closed again by a window the solve arranges, so
+                   ' its opening is what counts.
+                   Dim opened As New List(Of String)
+                   Dim note As EventHandler = Sub(menu, e) opened.Add(CType(menu, ToolStripDropDown).OwnerItem.Name)
+                   AddHandler main.WINDOWtsm.DropDown.Opened, note
+                   AddHandler main.FileTSM.DropDown.Opened, note
+                   Try
+                       Solve()
+                       Application.DoEvents()
+                       MenuItem(main.MODULEtsm, "Inventory").PerformClick()
+                       Application.DoEvents()
+                   Finally
+                       RemoveHandler main.WINDOWtsm.DropDown.Opened, note
+                       RemoveHandler main.FileTSM.DropDown.Opened, note
+                       main.FileTSM.HideDropDown()
+                   End Try
+                   Assert.Equal({"WINDOWtsm", "FileTSM"}, opened)   ' SOLUTIONS after the solve, FILE after the switch
                    Assert.Equal(before, cells())
                    Assert.False(dataHasBeenModified)
                End Sub)
