@@ -155,8 +155,9 @@ L1:
             'determine category from random generated observation
             For m = 1 To nrows
                 ' Picks the first category whose cumulative value reaches the draw. If none does,
-                ' the loop ends with m = nrows + 1, so the draw is counted in the totals row.
-                If rndx <= a(m, 4) Then Exit For
+                ' the loop ends with m = nrows + 1, so the draw is counted in the totals row. Both
+                ' are rounded to 6 places: the sums carry rounding error (.35 as .3499999940).
+                If Math.Round(rndx, 6) <= Math.Round(a(m, 4), 6) Then Exit For
             Next m
             rnds(i) = rndx
             icats(i) = m
