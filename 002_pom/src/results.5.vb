@@ -35,6 +35,7 @@ Partial Public Class results
         Dim file1 As String
         Dim num As String
         Dim too_many_boxes As Integer
+        Dim lastName As String = fName
 
         ' The direct-load path skips the be check, the cell capture and the Select, and goes
         ' straight to LoadFile.
@@ -445,8 +446,12 @@ LoadFile:
                 End If
 
                 wd = ioRead(fName)
-                ' When reading fails, the load stops before any window or toolbar is changed.
+                ' When reading fails, the load stops before any window or toolbar is changed, and
+                ' the caption and fName name the problem that is still open.
                 If wd = False Then
+                    fName = lastName
+                    Me.Text = Progname
+                    If fName <> "" Then Me.Text = Progname & " - " & fName
                     Exit Sub
                 End If
 

@@ -231,6 +231,26 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Sub SaveAfterARefusedOpenWritesTheProblemStillOpen()
+        Ui.Run(Sub()
+                   Dim main = pom.My.MyProject.Forms.results
+                   Dim todo = Path.Combine(folder, "todo.txt")
+                   File.WriteAllText(todo, "buy milk")
+                   NewProblem("Forecasting", "Time Series Analysis", 2)
+                   fName = Path.Combine(folder, "umbrella.for")
+                   main.SaveTSM.PerformClick()
+                   Ui.Dialog = Sub(f) Answer(main.CMDialog1, todo)
+                   main.OPENTSM.PerformClick()
+                   Assert.Equal({"WARNING: " & todo & ": Problem with file - check name, drive doors"}, Ui.Messages)
+                   Enter({5})
+                   main.SaveTSM.PerformClick()
+                   Assert.Equal("buy milk", File.ReadAllText(todo))
+                   main.handleFiles32(Path.Combine(folder, "umbrella.for"), -999)
+                   Assert.Equal(5.0, a(1, 1))
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub ALongPathIsShortenedInTheRecentFilesList()
         Ui.Run(Sub()
                    Dim main = pom.My.MyProject.Forms.results
