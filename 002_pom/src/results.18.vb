@@ -269,11 +269,12 @@ finish:
             If (leftx(modname, 3) = "Acc") Then
                 m = "ACC"
             End If
-            ' Filters are built as "Name|*.EXT|" pairs, the description|pattern form that file
-            ' dialogs use. Separators and DISPLAY entries get no filter, but DISPLAY entries still
-            ' get a menu item.
+            ' Filters are built as "Name|*.ext|" pairs, the description|pattern form that file
+            ' dialogs use, in lower case as files are saved (Mono's dialog matches by case).
+            ' Separators and DISPLAY entries get no filter, but DISPLAY entries still get a menu
+            ' item.
             If UCase(leftx(g, 7)) <> "DISPLAY" And leftx(g, 1) <> "-" Then
-                yexpmes = (yexpmes + g + "|") + "*." + m + "|"
+                yexpmes = (yexpmes + g + "|") + "*." + LCase(m) + "|"
             End If
 
         Next

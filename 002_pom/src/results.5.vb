@@ -400,7 +400,7 @@ OpenFile:
                 If modName <> "" Then
                     ' The filter is the module entry followed by yexpmes without its last
                     ' character.
-                    CMDialog1.Filter = modName + "|*." + UCase(yext) + "|" + leftx(yexpmes, Len(yexpmes) - 1)
+                    CMDialog1.Filter = modName + "|*." + LCase(yext) + "|" + leftx(yexpmes, Len(yexpmes) - 1)
                 Else
                     CMDialog1.Filter = "Select a module|*." + LCase(yext) + "|" + leftx(yexpmes, Len(yexpmes) - 1)
                 End If

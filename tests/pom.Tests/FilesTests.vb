@@ -179,7 +179,11 @@ Public Class FilesTests
                        fName = Path.Combine(dir, n & ".for")
                        main.SaveTSM.PerformClick()
                    Next
-                   Ui.Dialog = Sub(f) Answer(main.CMDialog1, Path.Combine(dir, "a.for"))
+                   Ui.Dialog = Sub(f)
+                                   ' The dialog's pattern for the module lists the saved problems.
+                                   Assert.Equal(3, Directory.GetFiles(dir, main.CMDialog1.Filter.Split("|"c)(1)).Length)
+                                   Answer(main.CMDialog1, Path.Combine(dir, "a.for"))
+                               End Sub
                    main.OPENTSM.PerformClick()
                    Assert.Equal(Of Object)({"a.for", 97.0, True}, {Path.GetFileName(fName), a(1, 1), main.NextFileTSB.Enabled})
                    main.NextFileTSB.PerformClick()
