@@ -225,7 +225,9 @@ Partial Public Class dataFormV5
         ' In LIN data rows the last column shows the equation built from data row line - 1, so
         ' grid row n maps to data row n - 1.
         If line > 0 And yext = "LIN" Then
-            Problem.Item((Problem.ColumnCount - 1), line).Value = lp_makeEquation((line - 1))
+            ' Mono raises CellValueChanged for an equal new string too, so only a change is written.
+            Dim s As String = lp_makeEquation((line - 1))
+            If CStr(Problem.Item((Problem.ColumnCount - 1), line).Value) <> s Then Problem.Item((Problem.ColumnCount - 1), line).Value = s
         Else
 
             problemCellUpdate(line, col, sender.currentcell.Value)

@@ -317,7 +317,9 @@ checkchar:
             ' For LIN rows below row 0, the last column is rebuilt from the model with index iR -
             ' 1, so grid row 1 is constraint 0. These rows skip problemCellUpdate.
             If iR > 0 And DrawDeclIOV5.yext = "LIN" Then 'lin pro
-                Problem(Problem.ColumnCount - 1, iR).Value = ABPOMQM5.lp_makeEquation(iR - 1)
+                ' Mono raises CellValueChanged for an equal new string too, so only a change is written.
+                Dim s As String = ABPOMQM5.lp_makeEquation(iR - 1)
+                If CStr(Problem(Problem.ColumnCount - 1, iR).Value) <> s Then Problem(Problem.ColumnCount - 1, iR).Value = s
                 Exit Sub
             End If
             problemCellUpdate(iR, iC, sender.currentcell.Value)

@@ -134,6 +134,23 @@ Public Class ModulesBTests
     End Sub
 
     <Fact>
+    Sub LinearProgramCellsPassedOverLeaveTheDataUnmodified()
+        Ui.Run(Sub()
+                   NewProblem("Linear Programming", "", 2, 2)
+                   User.Enter({3, 5}, {1, 1, Nothing, 14}, {0, 2, Nothing, 12})
+                   dataHasBeenModified = False   ' as after a save
+                   Dim g = dataform.Problem
+                   g.CurrentCell = g.Item(1, 2)   ' constraint 1's X1, then constraint 2's, typing nothing
+                   g.CurrentCell = g.Item(1, 3)
+                   Assert.False(dataHasBeenModified)
+                   EnterFrom(2, {4})
+                   g.CurrentCell = g.Item(1, 3)
+                   Assert.Equal("4X 1 + X 2 <= 14", CStr(g.Item(5, 2).Value).Trim())
+                   Assert.True(dataHasBeenModified)
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub LinearProgramMinimizesWithGreaterThanRows()
         Ui.Run(Sub()
                    NewProblem("Linear Programming", "", 2, 2, Sub(c) c.option12.Checked = True)
