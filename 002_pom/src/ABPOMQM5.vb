@@ -1970,11 +1970,13 @@ OwnPredecessor:
 
     ''' <summary>
     ''' Hands a grid's font to its cells and makes its rows high enough for it, as a grid's
-    ''' FontChanged asks: Mono's grid does neither, and draws no text in a row lower than the font.
+    ''' FontChanged asks: Mono's grid does neither, and draws no text in a row lower than the line
+    ''' it measures (TextRenderer) and the cell's borders, which for some fonts (DejaVu) is more
+    ''' than the font's Height.
     ''' </summary>
     Public Sub ssFontToCells(grid As DataGridView)
         grid.DefaultCellStyle.Font = grid.Font
-        grid.RowTemplate.Height = grid.Font.Height + 4
+        grid.RowTemplate.Height = Math.Max(grid.Font.Height + 4, TextRenderer.MeasureText("X", grid.Font).Height + 6)
         For Each r As DataGridViewRow In grid.Rows
             r.Height = grid.RowTemplate.Height
         Next

@@ -98,15 +98,19 @@ Public Class EditFormatToolsTests
     Sub AFontSizeFromTheToolbarShowsInTheGridsCells()
         Ui.Run(Sub()
                    NewProblem("Transportation", "", 2, 2)
-                   main.TSCBfontSize.SelectedItem = "16"
-                   Dim g = dataform.Problem
-                   Dim size = g.Item(1, 1).InheritedStyle.Font.Size
-                   Dim cell = g.GetCellDisplayRectangle(1, 1, False)
-                   Dim bmp As New Drawing.Bitmap(g.Width, g.Height)
-                   g.DrawToBitmap(bmp, g.ClientRectangle)
-                   main.TSCBfontSize.SelectedItem = "10"
-                   Assert.Equal(16.0F, size)
-                   Assert.True(Enumerable.Range(cell.X, cell.Width - 1).Any(Function(x) Enumerable.Range(cell.Y, cell.Height - 1).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)), "no text drawn in " & cell.ToString())
+                   For Each name In {"Arial", "DejaVu Serif"}
+                       main.TSCBfont.SelectedItem = name
+                       main.TSCBfontSize.SelectedItem = "16"
+                       Dim g = dataform.Problem
+                       Dim size = g.Item(1, 1).InheritedStyle.Font.Size
+                       Dim cell = g.GetCellDisplayRectangle(1, 1, False)
+                       Dim bmp As New Drawing.Bitmap(g.Width, g.Height)
+                       g.DrawToBitmap(bmp, g.ClientRectangle)
+                       main.TSCBfont.SelectedItem = "Arial"
+                       main.TSCBfontSize.SelectedItem = "10"
+                       Assert.Equal(16.0F, size)
+                       Assert.True(Enumerable.Range(cell.X, cell.Width - 1).Any(Function(x) Enumerable.Range(cell.Y, cell.Height - 1).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)), name & ": no text drawn in " & cell.ToString())
+                   Next
                End Sub)
     End Sub
 
