@@ -574,6 +574,11 @@ LoadFile:
                         Exit Sub
                     End If
                 End If
+                ' The forms are disposed before End: Mono would finalize them after it, and the
+                ' Quit box owned by this window would lay it out again over toolbar images gone.
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    f.Dispose()
+                Next
                 End
 
 
