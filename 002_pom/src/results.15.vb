@@ -1,5 +1,7 @@
 Partial Public Class results
     Private be As Boolean
+    ' Set by run_POMQM_module when the SOLUTIONS menu is to drop down after the solve.
+    Private dropSolutions As Boolean
 
     Public Sub gosubEndSolve()
         unloadinggraph = True
@@ -113,6 +115,7 @@ Partial Public Class results
         output5.Problem.CurrentCell = Nothing
         output6.Problem.CurrentCell = Nothing
         resizeResults()
+        If dropSolutions Then dropSolutions = False : BeginInvoke(New MethodInvoker(AddressOf WINDOWtsm.ShowDropDown))
 
     End Sub
 

@@ -616,13 +616,13 @@ Partial Public Class results
                     solutionNote.Width = Frames7.Width - 10
 
                 End If
-                ' After a full solve with dropWindow on, the SOLUTIONS menu drops down once the
-                ' solve's windows have settled.
+                ' After a full solve with dropWindow on, the SOLUTIONS menu is to drop down; the
+                ' caller drops it once the solve is done, as a window message of the solve closes it.
                 If stepwaspushed = False Then
                     If dropWindow = True Then
                         If yext <> "DEC" Or submodel <> 3 Then
                             If Me.WINDOWtsm.Enabled = True Then
-                                BeginInvoke(New MethodInvoker(AddressOf WINDOWtsm.ShowDropDown))
+                                dropSolutions = True
                             End If
                         End If
                     End If

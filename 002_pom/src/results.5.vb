@@ -275,6 +275,7 @@ Partial Public Class results
                     Exit Sub
                 ElseIf SOLVETSM.Text = "&Finish" Then
                     solve(3, success)
+                    If dropSolutions Then dropSolutions = False : BeginInvoke(New MethodInvoker(AddressOf WINDOWtsm.ShowDropDown))
                     WINDOWtsm.Enabled = True
                     copyCellTSB.Enabled = WINDOWtsm.Enabled
                 Else

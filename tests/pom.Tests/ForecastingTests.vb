@@ -18,11 +18,15 @@ Public Class ForecastingTests
                    Dim main = pom.My.MyProject.Forms.results
                    NewProblem("Forecasting", "Time Series Analysis", 3)
                    Enter({10}, {12}, {14})
+                   Solve()   ' a first solve, and back to the data
+                   Application.DoEvents()
+                   main.WINDOWtsm.HideDropDown()
+                   main.EDITDATAtsm.PerformClick()
                    dataHasBeenModified = False   ' as after a save
                    Dim cells = Function() String.Join("|", dataform.Problem.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).Select(Function(c) CStr(c.Value)))
                    Dim before = cells()
-                   ' A menu that drops down may be closed again by a window the solve arranges, so
-                   ' its opening is what counts.
+                   ' Each menu drops down once; SOLUTIONS is still open once the solve's window
+                   ' messages have run.
                    Dim opened As New List(Of String)
                    Dim note As EventHandler = Sub(menu, e) opened.Add(CType(menu, ToolStripDropDown).OwnerItem.Name)
                    AddHandler main.WINDOWtsm.DropDown.Opened, note
@@ -30,6 +34,7 @@ Public Class ForecastingTests
                    Try
                        Solve()
                        Application.DoEvents()
+                       Assert.True(main.WINDOWtsm.DropDown.Visible)
                        MenuItem(main.MODULEtsm, "Inventory").PerformClick()
                        Application.DoEvents()
                    Finally
