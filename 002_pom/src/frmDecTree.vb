@@ -366,7 +366,6 @@ Public Class frmDecTree
                 End If
             Next i
         Next nTimes
-        Application.DoEvents()
     End Sub
 
 

@@ -223,6 +223,23 @@ Public Class PrintGraphTests
     End Sub
 
     ''' <summary>
+    ''' The tree's repaint runs no other window message: a right click's button-up and menu ran
+    ''' inside it, and the menu's clicks went to the tree.
+    ''' </summary>
+    <Fact>
+    Sub TreeRepaintRunsNoOtherMessage()
+        Ui.Run(Sub()
+                   NewProblem("Decision Analysis", "Decision Trees", 0)
+                   Dim t = pom.My.MyProject.Forms.frmDecTree
+                   Dim ran = False
+                   t.BeginInvoke(Sub() ran = True)
+                   t.Refresh()
+                   Assert.False(ran)
+                   Application.DoEvents()
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Build (cost 10) leads to an event: 100 with probability 0.6, -40 with 0.4, so 44 - 10 = 34;
     ''' Wait, switched to a decision node, is worth 20. The root takes the larger, 34.
     ''' </summary>
