@@ -139,27 +139,17 @@ Public Class ModulesCTests
                        ' Cumulative .5 and 1: 30 and 10 draw value 1, 70 draws value 2.
                        Assert.Equal("2", Shown("Category 1", 6))
                        Assert.Equal("1", Shown("Category 2", 6))
-                   Finally
-                       booknumber = 1
-                       Main.setAuthor()
-                   End Try
-               End Sub)
-    End Sub
-
-    <Fact>
-    Sub SimulationDrawOnACumulativeValueCountsInTheCategoryItCloses()
-        Ui.Run(Sub()
-                   Try
-                       booknumber = 2
-                       Main.setAuthor()
+                       ' A draw equal to a cumulative value counts in the category it closes.
+                       dataHasBeenModified = False   ' as after a save
                        NewProblem("Simulation", "", 4, 4)
                        Enter({0, 10}, {1, 25}, {2, 40}, {3, 25})   ' cumulative .10, .35, .75, 1
-                       Main.Combo1.SelectedIndex = 3   ' User enters random numbers
+                       Main.Combo1.SelectedIndex = 3
                        EnterFrom(5, {10}, {35}, {75}, {99})
                        Solve()
                        For n = 1 To 4
                            Assert.Equal("1", Shown("Category " & n, 6))
                        Next
+                       dataHasBeenModified = False
                        NewProblem("Simulation", "", 3, 2)
                        Enter({0, 70}, {1, 10}, {2, 20})   ' cumulative .7, .8, 1
                        Main.Combo1.SelectedIndex = 3

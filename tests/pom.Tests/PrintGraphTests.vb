@@ -216,26 +216,15 @@ Public Class PrintGraphTests
                    t.scrollNumToAdd.Value = 2 : t.cmdAddBranches.PerformClick()
                    t.scrollNode.Value = 3 : t.txtProfit.Text = "10"
                    Solve()
-                   Dim blue = SavedDots(t, Point.Empty, t.SaveAsBMP, t.SaveFileDialog1, Color.Blue)
-                   Assert.True(blue > 10, blue & " blue dots of the values and the chosen branch")
-                   pom.My.MyProject.Forms.results.EditDecTreeTSM.PerformClick()
-               End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' The tree's repaint runs no other window message: a right click's button-up and menu ran
-    ''' inside it, and the menu's clicks went to the tree.
-    ''' </summary>
-    <Fact>
-    Sub TreeRepaintRunsNoOtherMessage()
-        Ui.Run(Sub()
-                   NewProblem("Decision Analysis", "Decision Trees", 0)
-                   Dim t = pom.My.MyProject.Forms.frmDecTree
+                   ' The repaint runs no other window message: a right click's button-up and menu
+                   ' ran inside it, and the menu's clicks went to the tree.
                    Dim ran = False
                    t.BeginInvoke(Sub() ran = True)
                    t.Refresh()
                    Assert.False(ran)
-                   Application.DoEvents()
+                   Dim blue = SavedDots(t, Point.Empty, t.SaveAsBMP, t.SaveFileDialog1, Color.Blue)
+                   Assert.True(blue > 10, blue & " blue dots of the values and the chosen branch")
+                   pom.My.MyProject.Forms.results.EditDecTreeTSM.PerformClick()
                End Sub)
     End Sub
 
