@@ -250,6 +250,9 @@ Partial Public Class results
             Application.DoEvents()
 
             output2.Show()
+            ' Mono raises Activated at a window's first Show but not always when it is shown again, so
+            ' a window its Activated handler has not opened for this solve is opened here.
+            If Not windowIsOpen(2) Then output2.outputWindow_Activated(output2, EventArgs.Empty)
 
         End If
 
@@ -271,6 +274,7 @@ Partial Public Class results
             Application.DoEvents()
 
             output3.Show()
+            If Not windowIsOpen(3) Then output3.outputWindow_Activated(output3, EventArgs.Empty)
 
         End If
 
@@ -291,6 +295,7 @@ Partial Public Class results
             Application.DoEvents()
 
             output4.Show()
+            If Not windowIsOpen(4) Then output4.outputWindow_Activated(output4, EventArgs.Empty)
 
         End If
 
@@ -311,6 +316,7 @@ Partial Public Class results
             Application.DoEvents()
 
             output5.Show()
+            If Not windowIsOpen(5) Then output5.outputWindow_Activated(output5, EventArgs.Empty)
 
         End If
 
@@ -331,6 +337,7 @@ Partial Public Class results
             Application.DoEvents()
 
             output6.Show()
+            If Not windowIsOpen(6) Then output6.outputWindow_Activated(output6, EventArgs.Empty)
 
         End If
 

@@ -271,8 +271,9 @@ Partial Public Class graphout
         If yext = "LIN" Then graphsetup()
     End Sub
     Private Sub graphout_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
-        ' A minimized window is hidden and graphoutDummy is shown in its place.
-        If WindowState = FormWindowState.Minimized Then
+        ' A minimized window on screen is hidden and graphoutDummy is shown in its place. Mono
+        ' raises this also for the hidden window whose state is set.
+        If WindowState = FormWindowState.Minimized And Visible Then
             Hide()
             graphoutDummy.Visible = True
         End If

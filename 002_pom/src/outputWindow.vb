@@ -1,6 +1,6 @@
 Public Class outputWindow
 
-    Private Sub outputWindow_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
+    Friend Sub outputWindow_Activated(sender As Object, e As System.EventArgs) Handles Me.Activated
         If closingSolutions = True Then Exit Sub
 
         Dim myindex As Integer

@@ -255,9 +255,12 @@ Partial Public Class results
                 Next
                 GoTo LoadFile
             Case "id_solve", "id_solvedectree"
+                ' Each solve opens its results windows afresh, as the first solve does.
                 For i = 1 To 6
                     doNotActivateWindows(i) = False
+                    windowIsOpen(i) = False
                 Next i
+                closingSolutions = False
                 output1.Label1.Visible = False
                 resultsWidth = Me.Width
                 ' The pending cell edit is written into the data before solving.

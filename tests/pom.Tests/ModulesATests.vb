@@ -66,6 +66,14 @@ Public Class ModulesATests
                    Assert.Equal("Optimal cost = $150", Header(output1.Problem))
                    Assert.Equal("5/$25", Shown("Source 2", 1, Window(5)))
                    Assert.Equal("[2]", Shown("Source 1", 2, Window(3)))
+                   ' A second solve with other data refills windows 2 to 6 and lays them out again, unchosen.
+                   pom.My.MyProject.Forms.results.endSolveTSB.PerformClick()
+                   EnterFrom(1, {5, 4, 8, 20}, {2, 3, 1, 30})
+                   Solve()
+                   Assert.Equal({"2", "[2]", "(2)", "10/$20", "Destination 2"},
+                                {Shown("Source 1", 1, output2.Problem), Shown("Source 1", 1, output3.Problem), Shown("Source 1", 1, output4.Problem),
+                                 Shown("Source 2", 1, output5.Problem), Shown("Source 1", 1, output6.Problem)})
+                   Assert.All({output2, output3, output4, output5, output6}, Sub(w) Assert.Equal(FormWindowState.Normal, w.WindowState))
                End Sub)
     End Sub
 
