@@ -271,9 +271,9 @@ Partial Public Class graphout
         If yext = "LIN" Then graphsetup()
     End Sub
     Private Sub graphout_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
-        ' A minimized window on screen is hidden and graphoutDummy is shown in its place. Mono
-        ' raises this also for the hidden window whose state is set.
-        If WindowState = FormWindowState.Minimized And Visible Then
+        ' A minimized window is hidden and graphoutDummy is shown in its place, when the solve has
+        ' a graph (Mono raises this also when a solve without one sets the hidden window's state).
+        If WindowState = FormWindowState.Minimized And capgraph <> "" Then
             Hide()
             graphoutDummy.Visible = True
         End If
