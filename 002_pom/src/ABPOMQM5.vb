@@ -1148,7 +1148,7 @@ Partial Module ABPOMQM5
         months(10) = "October"
         months(11) = "November"
         months(12) = "December"
-        sqcmethod(1) = "4 sigma (9999.37%)"
+        sqcmethod(1) = "4 sigma (99.9937%)"
         sqcmethod(2) = "3 sigma (99.73%)"
         sqcmethod(3) = "2 sigma (95.45%)"
         sqcmethod(4) = "1 sigma (68.27%)"
@@ -1555,7 +1555,7 @@ ErrorHandler:
                     For jTask = iTask + 1 To ntasks
                         If Trim(DrawDeclIOV5.yrname(iTask)) = Trim(DrawDeclIOV5.yrname(jTask)) Then
                             emes1 = "Two branches have the same name - " & Trim(DrawDeclIOV5.yrname(iTask)) & ". See rows" & DrawDeclIOV5.yrname(iTask) & " and" & DrawDeclIOV5.yrname(jTask) & "."
-                            dataform.Problem.CurrentCell = dataform.Problem(jTask - 1, iTask)
+                            dataform.Problem.CurrentCell = dataform.Problem(0, jTask - 1)
                             errCode = 10
                             GoTo ReportError
                         End If
@@ -1658,7 +1658,7 @@ NextPred:
                     ' Node numbers above 999 are rejected. The code -70 becomes 70 when negated at
                     ' ReportError, so the fixed message of case 70 is shown.
                     If DrawDeclIOV5.a(iRow, 1) > 999 Or DrawDeclIOV5.a(iRow, 2) > 999 Then
-                        dataform.Problem.CurrentCell = dataform.Problem(1, iTask)
+                        dataform.Problem.CurrentCell = dataform.Problem(1, iRow - 1)
                         errCode = -70
                         GoTo ReportError
                     End If
@@ -1669,9 +1669,9 @@ NextPred:
                         ' For DEC a branch whose start and end node are equal is only highlighted;
                         ' every other model reports error 14.
                         If DrawDeclIOV5.yext = "DEC" Then
-                            dataform.Problem.CurrentCell = dataform.Problem(iRow, jTask)
+                            dataform.Problem.CurrentCell = dataform.Problem(2, iRow - 1)
                         Else
-                            dataform.Problem.CurrentCell = dataform.Problem(iRow - 1, jTask)
+                            dataform.Problem.CurrentCell = dataform.Problem(2, iRow - 1)
                             errCode = 14
                             GoTo ReportError
                         End If
@@ -2431,7 +2431,7 @@ WriteError:
     ''' <summary>
     ''' getorput 1 reads; any other value writes.
     ''' </summary>
-    Public Sub iniSubsLong(getorput As Integer, section As String, key As String, item As Long, defaultnum As Long)
+    Public Sub iniSubsLong(getorput As Integer, section As String, key As String, ByRef item As Long, defaultnum As Long)
         Dim defaultText, itemText As String
         If getorput = 1 Then
             defaultText = Str(defaultnum)
@@ -3040,8 +3040,7 @@ ShowTableau:
             If DrawDeclIOV5.Taylor Then
                 rhsDisplayCol = 2
                 colOffset = 2
-            End If
-            If DrawDeclIOV5.Render Then
+            Else
                 rhsDisplayCol = var + 1
                 colOffset = 1
             End If
