@@ -1122,6 +1122,7 @@ Skip_booknumber_Eldavex:
             Select Case yext
                 Case "DEC"
                     If submodel = 5 Then hScrolls2.Minimum = 1 'This is for preference models
+                    hScrolls2.Maximum = 10
                 Case "PRD"
                     hScrolls2.Minimum = 1
                 Case "WOR"
