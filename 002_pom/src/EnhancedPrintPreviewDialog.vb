@@ -43,6 +43,7 @@ Public Class EnhancedPrintPreviewDialog
         End With
         Dim myPrintDialogResult As DialogResult
         myPrintDialogResult = myPrintDialog.ShowDialog
+        myPrintDialog.Dispose()
         If myPrintDialogResult = Windows.Forms.DialogResult.OK Then
             Document.Print()
         End If
