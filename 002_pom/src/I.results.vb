@@ -950,7 +950,7 @@ godl:
                 Next
                 ' Repeated item names must agree. Lot sizes and minimum quantities are compared
                 ' only when either value exceeds 1, and inventory only when both are at least 1.
-                For x = 3 To nrows
+                For x = 2 To nrows
                     n = yrname(x)   'check if name of item x is the same as the name of any other item y where y < x
                     For y = 1 To x - 1
                         If n = yrname(y) Then   'if itme names are the same
