@@ -299,8 +299,8 @@ sss2:
             a(p, jFin) = startTime + value - 1
 
             ' Time in system
-            If (a(p, jReceived) > 0) Then a(p, jTime) = a(p, jFin) - a(p, jReceived) + 1
             If (a(p, jReceived) > 0) Then a(p, jTime) = a(p, jFin) - value1 + 1
+            If (a(p, jReceived) > 0) Then a(p, jTime) = a(p, jFin) - a(p, jReceived) + 1
 
             If (a(p, jReceived) <= 0) Then
                 a(p, jTime) = a(p, jFin)
