@@ -12,7 +12,7 @@ Partial Module solvePOM
         Dim ncc As Integer, result As Integer, Lcol As Integer
         Dim Lrow As Integer, zero As Integer, ik As Integer, kk As Integer
         Dim jj As Integer, tg As Integer
-        Dim tcost As Integer
+        Dim tcost As Double
         Dim tcost1 As Single, kntb As Integer, kntl As Integer, kntr1 As Integer, kntro1 As Integer
         Dim csto As Object
         Dim ijk As Integer, km As String
@@ -70,6 +70,7 @@ Partial Module solvePOM
             multiple_solutions = True
             ep1 = 0
 143:
+            result = 0
             ' Pairwise exchange. The GoTo 143 below restarts this scan after every swap. The cost
             ' strictly drops on each swap, so the loop always ends.
             For ncost = 1 To DrawDeclIOV5.nrows - 1
@@ -105,9 +106,8 @@ layout2:
                             ''test tcost is since ik &kk are assumed in their places
                             '' csto is the cost with ik and kk swapped.
                             '' IF (=) with no swap-if <); change
-                            result = 0
                             ' Only a strict drop causes a swap. A tie just flags that alternative
-                            ' solutions exist, and result is reset for every pair.
+                            ' solutions exist, and result is reset each time the scan restarts.
                             If csto = tcost Then result = 1
                             If csto < tcost Then
                                 SWAP(room(ncost), room(zero))
