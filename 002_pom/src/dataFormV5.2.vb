@@ -299,9 +299,9 @@ erx:
                 Case Chr(10)
 
                     ' A line feed writes the last field of the row and resumes at the starting
-                    ' column of the next row. Stepping past RowCount ends the paste without a
+                    ' column of the next row. A line past the last row ends the paste with a
                     ' message.
-                    If row0 > Problem.RowCount Then
+                    If row0 >= Problem.RowCount Then
                         MsgBox("It seems that you are trying to paste beyond the last row of the table.")
                         cellhasbeenmodified = False
                         Exit Sub
@@ -453,13 +453,20 @@ errx:
 #End Region
     ''' <summary>
     ''' Cells with a drop-down get no key handlers or context menu, so typing there is not watched;
-    ''' the LIN sign column still gets PreviewKeyDown. DirectCast needs a TextBox editing control
-    ''' and raises for any other cell type.
+    ''' the LIN, MIX and INT sign columns still get PreviewKeyDown and KeyPress. The handlers of the
+    ''' previous edit are taken off first, since the grid reuses its editing text box. DirectCast
+    ''' needs a TextBox editing control and raises for any other cell type.
     ''' </summary>
     Private Sub dgv_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles Problem.EditingControlShowing
         'add event handlers so that keydown events in the textbox can be watched
 
         Dim okToEdit As Boolean = True
+        Dim editBox As TextBox = TryCast(e.Control, TextBox)
+        If editBox IsNot Nothing Then
+            RemoveHandler editBox.PreviewKeyDown, AddressOf TextBox_PreviewKeyDown
+            RemoveHandler editBox.KeyPress, AddressOf TextBox_keyPress
+            RemoveHandler editBox.KeyUp, AddressOf textbox_keyup
+        End If
         Select Case yext
             Case "BRE"
                 If Problem.CurrentCell.ColumnIndex = 1 Then
@@ -473,13 +480,16 @@ errx:
                 If Problem.CurrentCell.ColumnIndex = Problem.ColumnCount - 3 Then
                     okToEdit = False
                     AddHandler DirectCast(e.Control, TextBox).PreviewKeyDown, AddressOf TextBox_PreviewKeyDown
+                    AddHandler DirectCast(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
                 End If
             Case "MIX", "INT" 'first page of linear programming point and click
-                If Problem.CurrentCell.RowIndex = Problem.RowCount - 1 And Problem.CurrentCell.ColumnIndex < Problem.ColumnCount - 2 Then
+                If Problem.CurrentCell.RowIndex = Problem.RowCount - 1 And Problem.CurrentCell.ColumnIndex < Problem.ColumnCount - 3 Then
                     okToEdit = False
                 End If
-                If Problem.CurrentCell.ColumnIndex = Problem.ColumnCount - 2 And Problem.CurrentCell.RowIndex < Problem.RowCount - 1 Then
+                If Problem.CurrentCell.ColumnIndex = Problem.ColumnCount - 3 And Problem.CurrentCell.RowIndex < Problem.RowCount - 1 Then
                     okToEdit = False
+                    AddHandler DirectCast(e.Control, TextBox).PreviewKeyDown, AddressOf TextBox_PreviewKeyDown
+                    AddHandler DirectCast(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
                 End If
         End Select
         If okToEdit Then
