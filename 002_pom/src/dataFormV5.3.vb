@@ -184,6 +184,7 @@ Partial Public Class dataFormV5
                     For j = 1 To Problem.Columns.Count - 1
                         a(i - 1, j) = k + 1
                     Next j
+                    j = Problem.CurrentCell.ColumnIndex
                 End If
         End Select
         ' Keep track of what has been selected so we won't get into an infinite loop
@@ -261,6 +262,7 @@ Partial Public Class dataFormV5
                 Case Else
                     ' Repeating the same rejected key shows no second message.
                     If lastkey_pressed = hideExit Then
+                        e.Handled = True
                         Exit Sub
                     End If
                     MsgBox("You must enter '<', '=' or '>' or use the dropdown box", MsgBoxStyle.OkOnly, Nothing)
