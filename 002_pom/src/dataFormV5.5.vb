@@ -157,30 +157,30 @@ notvarmax:
                         Me.Problem.Item(j, Row).Value = ""
                     End If
                     ' Maps code 1 to "<=", 2 to "=" and any other value to ">=". Cells are
-                    ' addressed by prow, and values are read from a(prow - 1, j).
+                    ' addressed by Row, and values are read from a(prow - 1, j).
                     If yext = "LIN" And j = Problem.ColumnCount - 3 And prow >= 2 Then
                         If (a(prow - 1, j) = 1) Then
-                            dataform.Problem.Item(j, prow).Value = "<="
+                            dataform.Problem.Item(j, Row).Value = "<="
                         ElseIf (a(prow - 1, j) = 2) Then
-                            dataform.Problem.Item(j, prow).Value = "="
+                            dataform.Problem.Item(j, Row).Value = "="
                         Else
 
-                            dataform.Problem.Item(j, prow).Value = ">="
+                            dataform.Problem.Item(j, Row).Value = ">="
                         End If
                     End If
 
                     If yext = "MIX" And j = Problem.ColumnCount - 3 And prow >= 2 Then
                         If (a(prow - 1, j) = 1) Then
-                            dataform.Problem.Item(j, prow).Value = "<="
+                            dataform.Problem.Item(j, Row).Value = "<="
                         ElseIf (a(prow - 1, j) = 2) Then
-                            dataform.Problem.Item(j, prow).Value = "="
+                            dataform.Problem.Item(j, Row).Value = "="
                         Else
-                            dataform.Problem.Item(j, prow).Value = ">="
+                            dataform.Problem.Item(j, Row).Value = ">="
                         End If
                     End If
 
                     ' Type codes: 1 is Integer, 2 is Real, and any other value is 0/1.
-                    If ((yext = "INT") Or ((yext = "MIX") And (prow = Problem.RowCount - 1) And (j < Problem.ColumnCount - 2))) Then
+                    If (((yext = "INT") Or (yext = "MIX")) And (prow = Problem.RowCount - 1) And (j < Problem.ColumnCount - 2)) Then
                         If (a(prow, j) = 1) Then
                             dataform.Problem.Item(j, prow).Value = "Integer"
                         ElseIf (a(prow, j) = 2) Then
