@@ -83,6 +83,7 @@ Partial Public Class dataFormV5
         If ad = 0 And myTop > 0 Then
             For Each c As DataGridViewColumn In Problem.Columns
                 c.HeaderText = DrawDeclIOV5.ycname(i)
+                i = i + 1
             Next
         ElseIf myTop = 0 Then
             For Each c As DataGridViewColumn In Problem.Columns
@@ -238,7 +239,7 @@ Partial Public Class dataFormV5
     End Sub
 
     ''' <summary>
-    ''' Removes only the first comma before Val, treating it as a grouping mark: "12,5" gives 125,
+    ''' Removes every comma before Val, treating each as a grouping mark: "12,5" gives 125,
     ''' not 12.5.
     ''' </summary>
     Private Function hVal(ByVal inText As String) As Object
@@ -261,7 +262,7 @@ Partial Public Class dataFormV5
             Else
                 r = ""
             End If
-            hVal = Val(l & r)
+            hVal = hVal(l & r)
         End If
     End Function
 
