@@ -219,6 +219,15 @@ Partial Public Class dataFormV5
                             If submodel = 2 And minmaxtog = 2 Then
                                 cell_input_type = 1
                             End If
+                            If submodel <= 1 And (minmaxtog = 1 Or minmaxtog = 2) Then
+                                If minmaxtog = 1 Then
+                                    instret = "Enter the numerical value of " & vertCellName
+                                ElseIf colError = 1 Then
+                                    instret = "Enter the midpoint of " & vertCellName
+                                Else
+                                    instret = "Enter the frequency (number of occurrences) for " & vertCellName
+                                End If
+                            End If
                         Case Is = "WOR"
                             If submodel = 1 Then
                                 cell_input_type = 2
