@@ -167,6 +167,7 @@ Public Class frmDecTree
             End If
             currentPrintValue = printValues
             frmDecTree_Visible = True
+            If grTree IsNot Nothing Then grTree.Dispose()
             grTree = Me.CreateGraphics
             hScale(nTimes)
             If nTimes = 1 Then
@@ -260,7 +261,8 @@ Public Class frmDecTree
                 ' 37.5.
                 If nodes(i).positionInParentSet = 1 Then
                     nodes(pointerarr).yCenter = nodes(pointerarr).yCenter + nodes(i).yCenter / 2
-                ElseIf nodes(i).positionInParentSet = nodes(pointerarr).children Then
+                End If
+                If nodes(i).positionInParentSet = nodes(pointerarr).children Then
                     nodes(pointerarr).yCenter = nodes(pointerarr).yCenter + nodes(i).yCenter / 2
                 End If
             Next j
@@ -383,6 +385,7 @@ Public Class frmDecTree
         Else
             grTree.DrawLine(currentPen2, x1, y1, x2, y2)
         End If
+        currentPen2.Dispose()
 
     End Sub
 
@@ -398,6 +401,7 @@ Public Class frmDecTree
         If rada = 0 Then rada = 1
 
         grTree.DrawEllipse(currentPen2, xcent - rada, ycent - rada, 2 * rada, 2 * rada)
+        currentPen2.Dispose()
 
     End Sub
 
@@ -533,6 +537,12 @@ Public Class frmDecTree
             ' 7..9, and slots 5 and 6 take the new branches.
             For i = maxnode + nadd To n + oldchildren + nadd Step -1
                 nodes(i) = nodes(i - nadd)
+            Next i
+            For i = n + oldchildren + nadd To maxnode + nadd
+                If nodes(i).startNode >= n + oldchildren Then
+                    nodes(i).startNode = nodes(i).startNode + nadd
+                    nodes(i).parent = nodes(i).parent + nadd
+                End If
             Next i
             nodes(parent).children = nodes(parent).children + nadd
 
@@ -692,7 +702,7 @@ Public Class frmDecTree
         End If
         currentPoint.Y = currentPoint.Y - hTextHeight(ultname)
 
-        hPrint(nodes(branchNum).name)
+        hPrint(ultname)
 
     End Sub
 
@@ -821,7 +831,7 @@ Public Class frmDecTree
     End Sub
 
     ''' <summary>
-    ''' Turns pixels into logical units. The 10 equals -gyMax at 100% zoom. The first node within
+    ''' Turns pixels into logical units, with gyMax as the top edge. The first node within
     ''' 2*recsize in both directions is selected. The right button is left for the context menu.
     ''' </summary>
     Private Sub frmDecTree_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
@@ -830,7 +840,7 @@ Public Class frmDecTree
         If Not e.Button = Windows.Forms.MouseButtons.Right Then
             For i = 1 To maxnode
                 If ABPOMQM5.abs(x1 - nodes(i).xCenter) < 2 * recsize Then
-                    If ABPOMQM5.abs(y1 - nodes(i).yCenter - 10) < 2 * recsize Then
+                    If ABPOMQM5.abs(y1 + gyMax - nodes(i).yCenter) < 2 * recsize Then
                         scrollNode.Value = i : Exit Sub
                     End If
                 End If
@@ -893,6 +903,7 @@ Public Class frmDecTree
             nodes(i).parent = mymap(k)
             nodes(i).startNode = mymap(k)
         Next i
+        scrollNode.Maximum = maxnode
         drawGraph(False)
     End Sub
 
@@ -953,11 +964,11 @@ Public Class frmDecTree
                 nodes(pointa).probability = nodes(newchild).probability
                 startStack = nodes(newchild).children
                 If startStack > 0 Then
-                    p = p + 1 : itemStack(p, 1) = newchild : itemStack(p, 2) = pointa
+                    p = p + 1 : itemStack(j + p - 1, 1) = newchild : itemStack(j + p - 1, 2) = pointa
                 End If
                 pointa = pointa + 1
             Next k
-            nodes(parent).decisionNode = nodes(decNode).decisionNode
+            nodes(parent).decisionNode = nodes(pointj).decisionNode
 
             p = p - 1
         End While
@@ -991,6 +1002,7 @@ Public Class frmDecTree
                 nodes(myY).Value = 0
             End If
             nodes(myY).childUsed = 0
+            nodes(myY).sumProb = 0
         Next myY
 
         ' Example: an event node with leaves of 100 and 40 at probability 0.5 each gets 70. A
@@ -1041,7 +1053,7 @@ Public Class frmDecTree
                 Else
                     nodes(myY2).Value = nodes(myY2).Value + (nodes(myY).Value + nodes(myY).cost) * nodes(myY).probability
                 End If
-                nodes(myY2).sumProb = nodes(myY2).sumProb = nodes(myY).probability
+                nodes(myY2).sumProb = nodes(myY2).sumProb + nodes(myY).probability
             End If
 
         Next myY
@@ -1063,9 +1075,10 @@ Public Class frmDecTree
 
         Dim img As Bitmap = GetFormImage()
         SaveFileDialog1.Filter = "bmp|*.bmp"
-        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then img.Dispose() : Exit Sub
         Dim strFilename As String = SaveFileDialog1.FileName
         img.Save(strFilename, System.Drawing.Imaging.ImageFormat.Bmp)
+        img.Dispose()
 
     End Sub
 
@@ -1092,6 +1105,8 @@ Public Class frmDecTree
 
         gFrmImage.ReleaseHdc(dc2)
         g.ReleaseHdc(dc1)
+        g.Dispose()
+        gFrmImage.Dispose()
 
         Return bmpFrmImage
 
@@ -1110,6 +1125,7 @@ Public Class frmDecTree
         previewDialog.Height = 600
         previewDialog.Document = PrintDocument1
         previewDialog.ShowDialog()
+        printImage.Dispose()
     End Sub
 
     ''' <summary>
@@ -1120,8 +1136,8 @@ Public Class frmDecTree
         Dim img As Bitmap = printImage
         Dim formWidth, formHeight, moveToX, moveToY As Int32
 
-        formWidth = Me.Width
-        formHeight = Me.Height
+        formWidth = Me.ClientSize.Width
+        formHeight = Me.ClientSize.Height
 
         With PrintDocument1.DefaultPageSettings.PaperSize
             If formWidth < .Width Then
