@@ -67,6 +67,7 @@ Public Class frmNormal
         Else
             gr.DrawLine(currentPen2, x1, y1, x2, y2)
         End If
+        currentPen2.Dispose()
     End Sub
 
     ''' <summary>
@@ -131,10 +132,12 @@ Public Class frmNormal
         Dim nc As Color
         Dim cds As Object
         cds = currentPen.DashStyle
+        currentPen.Dispose()
         currentPen = Nothing
         ' FromOle reads the value in the byte order that RGB() produces.
         nc = ColorTranslator.FromOle(c)
         currentPen = New System.Drawing.Pen(System.Drawing.Color.Black)    ' reset it
+        currentBrush.Dispose()
         currentBrush = DirectCast(System.Drawing.Brushes.Black, System.Drawing.SolidBrush)
         currentBrush = New System.Drawing.SolidBrush(System.Drawing.Color.Black)    ' reset it
         currentPen.Color = nc
@@ -171,7 +174,9 @@ Public Class frmNormal
 
         Select Case LCase(sender.name)
             Case "command13"
-                nTable32.Visible = True
+                If command13.Text = "&Data Entry" Then
+                    nTable32.Visible = True
+                End If
         End Select
     End Sub
 
@@ -267,7 +272,8 @@ Public Class frmNormal
                         window_number = window_number + 1
                         command10.Enabled = True
                     Case 4 ' no action
-                    Case 2 'no action
+                    Case 2 'end the wizard without computing
+                        window_number = 6
                     Case 1   '  Exit from the pop up window
                         PanelParameters.Visible = False
                         uncompute()
@@ -283,7 +289,7 @@ Public Class frmNormal
         frame3d11.Visible = False
         frame3d12.Visible = False
         frame3d13.Visible = False
-        frame3d15.Visible = False
+        frame3d14.Visible = False
         frame3d15.Visible = False
         Dim s As String
         Select Case window_number
@@ -423,6 +429,7 @@ Public Class frmNormal
             var = Val(text12.Text)
             If var <= 0 Then
                 MsgBox("The variance must be strictly greater than 0")
+                uncompute()
                 Exit Sub
             End If
             sd = sqr(var)
@@ -628,6 +635,7 @@ Public Class frmNormal
         PanelParameters.Visible = False
         nTable32.Visible = False
         Dim gridsize As Object
+        gr.Dispose()
         gr = Nothing    ' this might help eliminate the problems associated with the scroll bars
         ' The new Graphics has no transform, so scaled must be False here. The previous graph ends
         ' with hPrint, which clears it. Anything drawn through CreateGraphics is lost when the
@@ -710,7 +718,7 @@ Public Class frmNormal
             hPrint(s)
 
             s = prob_left
-            hCurrentY(NormalHgt2(4000 + zl * 1000))    'set center
+            hCurrentY(graphScale * NormalHgt2(4000 + zl * 1000))    'set center
             ' Lifts the probability label three text heights above the curve at the cutoff.
             currentPoint.Y = currentPoint.Y - 3 * sh
             sw = hTextwidth(s)
@@ -731,7 +739,7 @@ Public Class frmNormal
             hPrint(s)
 
             s = prob_right
-            hCurrentY(NormalHgt2(4000 + zr * 1000))    'set center
+            hCurrentY(graphScale * NormalHgt2(4000 + zr * 1000))    'set center
             currentPoint.Y = currentPoint.Y - 3 * sh
             sw = hTextwidth(s)
             hCurrentX(zr * graphScale)
@@ -744,10 +752,10 @@ Public Class frmNormal
             hCurrentY(0.5 * graphScale)    'set center
             sw = hTextwidth(s)
             If zl < -3.1 And zr < 3.1 Then
-                hCurrentX((-3 + zr) / 2)
+                hCurrentX((-3 + zr) * graphScale / 2)
                 currentPoint.X = currentPoint.X - sw / 2
             ElseIf zr > 3.1 And zl > -3.1 Then
-                hCurrentX((3 + zl) / 2)
+                hCurrentX((3 + zl) * graphScale / 2)
                 currentPoint.X = currentPoint.X - sw / 2
             ElseIf zl > -3.1 And zr < 3.1 Then
                 hCurrentX((zl + zr) * graphScale / 2)
@@ -805,6 +813,7 @@ Public Class frmNormal
         Dim tempWidth As Object
         tempStyle = currentPen.Color
         tempWidth = currentPen.Width
+        currentPen.Dispose()
         currentPen = New System.Drawing.Pen(System.Drawing.Color.Green)    ' reset it
         currentPen.Width = 1
         currentPen.Color = tempStyle
@@ -965,6 +974,7 @@ Public Class frmNormal
             Dim path As String = SaveFileDialog1.FileName
             bm.Save(path, System.Drawing.Imaging.ImageFormat.Bmp)
         End If
+        bm.Dispose()
     End Sub
 
     Private Function GetFormImage() As Bitmap
@@ -984,6 +994,8 @@ Public Class frmNormal
         ' drawn on again.
         g.ReleaseHdc(hDcScrap)
         gctobm.ReleaseHdc(hDCCutFromScreen)
+        gctobm.Dispose()
+        g.Dispose()
 
 
         Return bm
@@ -1009,14 +1021,15 @@ Public Class frmNormal
         'Call the ShowDialog method. This will trigger the document's
         'PrintPage event.
         PrintPreviewDialog1.ShowDialog()
+        printImage.Dispose()
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim bm As Bitmap = printImage
         Dim X As Integer
         Dim Y As Integer
-        Dim Width As Integer = Me.Width
-        Dim Height As Integer = Me.Height
+        Dim Width As Integer = Me.ClientSize.Width
+        Dim Height As Integer = Me.ClientSize.Height
         Dim Ps As Drawing.Printing.PaperSize = Me.PrintDocument1.DefaultPageSettings.PaperSize
         ' Centres the picture on the paper when it is smaller; otherwise it starts at the corner.
         If Width < Ps.Width Then
