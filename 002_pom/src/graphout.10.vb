@@ -17,6 +17,7 @@ Partial Public Class graphout
         ' Number of sample points; the arrays use indices 1 to i5.
         Dim i5 As Object = 200
         l = 1
+        bheight = binvb
         ' With l = 1 the x range is 0 to 2·qstar, for example 0 to 200 when qstar = 100.
         qmin = (1 - l) * qstar : xxmin = qmin : qmax = (1 + l) * qstar : xxmax = qmax
         ReDim quantity(i5), sincost(i5), intcost(i5), setupcost(i5), totcost(i5)
