@@ -25,6 +25,7 @@ Partial Public Class graphout
         ' When grprintnow is True, gr is not replaced and the background is not cleared, so
         ' drawing goes to whatever surface gr already holds.
         If grprintnow = False Then
+            If gr IsNot Nothing Then gr.Dispose()
             gr = Nothing
             gr = CreateGraphics()
 
@@ -256,7 +257,7 @@ errortrap:
             hbar(xx, yybase, xxend, yytop, solClranswer, True, 2)
             yy = hTextHeight("A")
 
-            yyvalV = Format(yytop, hx)
+            yyvalV = Format(yytop / graphScale, hx)
             hCurrentX(graphScale * (i))
             currentPoint.X = currentPoint.X - hTextwidth(yyvalV)
             hCurrentY(yytop)
