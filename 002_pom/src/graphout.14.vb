@@ -81,7 +81,7 @@ Partial Public Class graphout
             hPrint(teststr)
 
             teststr = prob_left
-            hCurrentY(NormalHgt2(4000 + z * 1000))
+            hCurrentY(NormalHgt2(4000 + z * 1000) * graphScale)
             currentPoint.Y -= 2 * textheight
             textwidth = hTextwidth(teststr)
             hCurrentX(z * graphScale)
