@@ -41,7 +41,7 @@ Partial Public Class graphout
 
         Select Case minmaxtog
             Case 1, 2 ' ungrouped, grouped
-                Select Case Me.CheckStatFreqChart.Checked
+                Select Case freqFake
                     Case False 'probability chart
                         If minmaxtog = 1 Then
                             yymin = 0 : yymax = statSort(nrows) : xxmin = 0 : xxmax = nrows
@@ -91,7 +91,7 @@ Partial Public Class graphout
                             ' Starts at 2 to join each bar top to the previous one. With fewer
                             ' than two rows no line is drawn.
                             For ii = 2 To nrows
-                                x1 = ii - 1 : y2 = a(ii - 1, 1) : x2 = ii : y1 = a(ii, 1)
+                                x1 = ii - 1 : y2 = a(ii - 1, minmaxtog) : x2 = ii : y1 = a(ii, minmaxtog)
                                 x1 = graphScale * x1 : x2 = graphScale * x2 : y2 = graphScale * y2 : y1 = graphScale * y1
                                 Call hline(x1, y2, x2, y1)
                             Next
@@ -111,10 +111,10 @@ Partial Public Class graphout
                         binWidth = Val(text3.Text)
                         ' This also keeps the divisor of the next line from being zero.
                         If binWidth < 1 Then binWidth = 1
-                        ' Integer division, plus one so the top value still gets a bin. For
+                        ' Whole part of the division, plus one so the top value still gets a bin. For
                         ' example, a range of 45 with width 10 gives 4 + 1 = 5 intervals, covering
                         ' a span of 50.
-                        interval = statRange \ binWidth + 1
+                        interval = Int(statRange / binWidth) + 1
                         Label10.Text = "This creates" & Str(interval) & " intervals"
                         Range = interval * binWidth
                         ' The start is half the spare span below statmin, so the bins sit centred
@@ -183,7 +183,7 @@ Partial Public Class graphout
             Case 3
                 yymin = 0 : yymax = -1.0E+30
                 For ii = 1 To nrows
-                    If a(ii, 2) > yymax Then yymax = a(ii, 2) * graphScale
+                    If a(ii, 2) * graphScale > yymax Then yymax = a(ii, 2) * graphScale
                 Next
                 xxmin = 0 : xxmax = nrows * graphScale
                 If minmaxtog = 2 Then
@@ -203,7 +203,7 @@ Partial Public Class graphout
                         x1 = graphScale * x1 : x2 = graphScale * x2 : y2 = graphScale * y2 : y1 = graphScale * y1
                         hbar(x1, y1, x2, y2, solClranswer, True, 4)
                         Call hCurrentX((x1 + x2) / 2)
-                        currentPoint.X = currentPoint.X - hTextwidth(hFrmt(y2)) / 2
+                        currentPoint.X = currentPoint.X - hTextwidth(hFrmt(y2 / graphScale)) / 2
                         hCurrentY(y2)
                         currentPoint.Y = currentPoint.Y - hTextHeight("A")
                         hPrint(hFrmt(y2 / graphScale))
