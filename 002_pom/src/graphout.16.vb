@@ -94,14 +94,15 @@ Partial Public Class graphout
 
             If mx < 15 Then
                 lbl = hTextHeight("A")
-                s = VB.Format(ht / graphScale, "#.####")
-                hCurrentX(i + 1)
+                s = VB.Format(b / graphScale, "#.####")
+                hCurrentX((i + 1) * graphScale)
                 currentPoint.X -= hTextwidth(s) / 2
 
-                If abs(ht + lbl - lastLabel) > 1.1 * lbl Then
-                    hCurrentY(ht)
+                If abs(b + lbl - lastLabel) > 1.1 * lbl Then
+                    hCurrentY(b)
                     currentPoint.Y -= 2 * lbl
                     hPrint(s)
+                    labelBase = b
                     lastLabel = labelBase + lbl
                 End If
                 hCurrentX(a + 1)
