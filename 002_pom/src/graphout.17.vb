@@ -403,7 +403,6 @@ Partial Public Class graphout
             actualstart = gymax * 0.25
             print_on_axis(4, 0, actualstart, "Smoothed data")
             actualstart = actualstart * grZoom.Value / 100
-            actualstart = actualstart * grZoom.Value / 100
 
             hDrawStyle(0) ' solid
             actualstart = actualstart + htext ' space between lines
