@@ -174,8 +174,8 @@ Partial Public Class graphout
             mmm = 0
             ' mmm is the furthest any sample mean lies outside the limits.
             For i = 1 To nrows
-                If a(i, 1) - sqc_z > mmm Then mmm = a(i, 1) - sqc_z
-                If sqc_aaa - a(i, 1) > mmm Then mmm = sqc_aaa - a(i, 1)
+                If a(i, jMean) - sqc_z > mmm Then mmm = a(i, jMean) - sqc_z
+                If sqc_aaa - a(i, jMean) > mmm Then mmm = sqc_aaa - a(i, jMean)
             Next i
 
             ' Prevents division by zero when both limits are equal.
