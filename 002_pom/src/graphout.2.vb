@@ -275,7 +275,7 @@ Partial Public Class graphout
             ' The lower chain is sorted by descending x so the walk returns to the start.
             For i = 1 To numSR - 1
                 For j = i + 1 To numSR
-                    If tmpYdata(i, 1) < tmpYdata(j, 1) Or (tmpYdata(i, 1) = tmpYdata(j, 1) And tmpYdata(i, 2) < tmpYdata(i, 1)) Then
+                    If tmpYdata(i, 1) < tmpYdata(j, 1) Or (tmpYdata(i, 1) = tmpYdata(j, 1) And tmpYdata(i, 2) < tmpYdata(j, 2)) Then
                         For k = 1 To 2
                             swap = tmpYdata(i, k)
                             tmpYdata(i, k) = tmpYdata(j, k)
@@ -438,12 +438,12 @@ tdkgambarijolagi:
         If yext = "INT" Then
             If xxmax <= 8 And yymax <= 8 Then intstrn = "x" Else intstrn = "."
             intstrn = "."
-            If xxmax < 41 And yymax < 41 Then
-                For j = 1 To xxmax
-                    For i = 1 To yymax
-                        x1 = j
+            If xxmax / lPmult < 41 And yymax / lPmult < 41 Then
+                For j = 1 To xxmax / lPmult
+                    For i = 1 To yymax / lPmult
+                        x1 = j * lPmult
                         hCurrentX(x1)
-                        x1 = i
+                        x1 = i * lPmult
                         hCurrentY(x1)
                         hPrint(intstrn)
                     Next i
@@ -473,11 +473,10 @@ tdkgambarijolagi:
         gy = ((gymax * 0.33) * grZoom.Value) / 100
         ' GOA has no objective line, so it has no isoprofit legend.
         If yext <> "GOA" Then
-            Call print_on_axis(4, 0, gy, "Isoprofit Line")
+            Call print_on_axis(4, 0, gymax * 0.33, "Isoprofit Line")
             ' Gambar iso-prof line
             Call hDrawStyle(2)
             gy = gy + 2 * LPTextHeight
-            gy = (gy * grZoom.Value) / 100
             Call hline(xxmax * ratio, gy, (gxmax * ratio2 * grZoom.Value) / 100, gy)
         End If
 
