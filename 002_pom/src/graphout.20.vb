@@ -33,6 +33,7 @@ Partial Public Class graphout
             Dim fname As String = SaveFileDialog1.FileName
             bmp.Save(fname, System.Drawing.Imaging.ImageFormat.Bmp)
         End If
+        bmp.Dispose()
     End Sub
     Public Function GetFormImage() As Bitmap
         ' The menu is closed and the graph brought to the front and drawn again first, so neither
@@ -57,6 +58,8 @@ Partial Public Class graphout
         ' because GDI+ refuses calls while an HDC is held.
         frm_g.ReleaseHdc(source)
         bmp_g.ReleaseHdc(dest)
+        bmp_g.Dispose()
+        frm_g.Dispose()
         Return bmp
     End Function
     Private Sub CopyImageToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyImageToolStripMenuItem.Click
@@ -77,13 +80,14 @@ Partial Public Class graphout
         dlgPrePview.Height = 700
         dlgPrePview.Document = PrintDocument1
         dlgPrePview.ShowDialog()
+        printImage.Dispose()
     End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         ' the duplicate image of the form
         Dim bmp As Bitmap = printImage
         Dim x, y As Integer
-        Dim fwidth As Integer = Me.Width
-        Dim fheight As Integer = Me.Height
+        Dim fwidth As Integer = Me.ClientSize.Width
+        Dim fheight As Integer = Me.ClientSize.Height
         ' get centered window
         With PrintDocument1.DefaultPageSettings.PaperSize
             ' Offsets are in the paper size's hundredths of an inch. For example, paper 850 wide
