@@ -121,6 +121,7 @@ Partial Public Class graphout
 
             Dim myBrush As New System.Drawing.SolidBrush(Color.Aqua)
             gr.FillPolygon(myBrush, corners)
+            myBrush.Dispose()
 
         End If
     End Sub
@@ -169,7 +170,7 @@ Partial Public Class graphout
             ' The endpoints are kept in the slot after the constraints, so corner needs at least
             ' nrows + 1 entries.
             corner(nrows + 1).y1 = y2
-            corner(nrows + 1).x1 = 0
+            corner(nrows + 1).x1 = x2
 
             Dim x1 = xxxx(1) - xxxx(2) / slope
             Dim y1 As Single = 0
@@ -324,6 +325,7 @@ Partial Public Class graphout
             hline(y, y0, x, y2)
 
         Next th
+        newFont.Dispose()
     End Sub
     ' Text is measured in pixels, as hPrint draws it; under Mono a font measured through the
     ' graph's scale is built at that scale and fails.
@@ -348,12 +350,14 @@ Partial Public Class graphout
 
         x = currentPen.DashStyle
 
+        currentPen.Dispose()
         currentPen = Nothing
 
         newColor = ColorTranslator.FromOle(CInt(c))
         currentPen = New System.Drawing.Pen(Color.Black)
 
         'set current brush for filling
+        If currentBrush IsNot Nothing Then currentBrush.Dispose()
         currentBrush = Brushes.Black
         currentBrush = New System.Drawing.SolidBrush(Color.Black)
 
@@ -364,6 +368,7 @@ Partial Public Class graphout
         Dim c1 As Color
 
         c1 = currentPen.Color
+        currentPen.Dispose()
 
         currentPen = New Pen(Color.Green)
 
@@ -387,6 +392,7 @@ Partial Public Class graphout
     Private Sub hdrawwidth(ByVal iSize As Object)
         Dim c1 As Color
         c1 = currentPen.Color
+        currentPen.Dispose()
         ' The new pen keeps the colour, but the dash style returns to solid.
         currentPen = New Pen(Color.Black, CSng(iSize))
         currentPen.Color = c1

@@ -357,6 +357,7 @@ Partial Public Class graphout
         gr.ResetTransform()
         myPen.Width = 1
         gr.DrawLine(myPen, pts(0), pts(1))
+        myPen.Dispose()
         gr.Transform = m
     End Sub
 

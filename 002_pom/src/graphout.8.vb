@@ -214,6 +214,7 @@ Partial Public Class graphout
         adx = radius
         If adx = 0 Then adx = 1 ' make sure that even the smallest segment shows up in the graph
         gr.DrawEllipse(cir, ax - adx, ady - adx, 2 * adx, 2 * adx)
+        cir.Dispose()
 
     End Sub
 
