@@ -158,8 +158,8 @@ Partial Public Class graphout
 
         Call hScale()
 
-        ' Holds indices 0 to 100; n above 100 raises an out-of-range error here.
-        Dim XMargin(100)
+        ' Holds indices 0 to n, one per node.
+        Dim XMargin(n)
         For j = 1 To n
             ix = xlevel(j)
             ' Each node is pushed right by 3% per index, e.g. node 5 on level 2 sits at 2*100*1.15
@@ -251,12 +251,12 @@ Partial Public Class graphout
                     al = dy - fy
                     investi = dx - fx
                     ' Atan of the slope is only valid when the target lies to the right; otherwise
-                    ' the angle is 0 and the line and head run horizontally.
+                    ' Atan2 gives the angle in the correct quadrant.
                     If investi > 0 Then
                         ir = al / investi
                         phi = Math.Atan(ir)
                     Else
-                        phi = 0
+                        phi = Math.Atan2(al, investi)
                     End If
 12:                    alpha = phi
                     ' 0.1*0.75*20*10 = 15, which equals the circle radius in Draw_Circles, so each
@@ -288,8 +288,8 @@ Partial Public Class graphout
                                     If a(w, icolsl) = 0 Then
                                         hdrawwidth(5)
                                         hforecolor(255)
-                                        hdrawwidth(1)
                                     Else
+                                        hdrawwidth(1)
                                         hforecolor(0)
                                     End If
                                 End If
