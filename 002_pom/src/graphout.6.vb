@@ -86,6 +86,8 @@ Partial Public Class graphout
 			rect = New Rectangle(CInt(x1), CInt(y1), CInt(x2 - x1), CInt(System.Math.Abs(y2 - y1)))
 			gr.FillRectangle(brush, rect)
 			gr.DrawRectangle(penBar, rect)
+			brush.Dispose()
+			penBar.Dispose()
 			
 		Else
 			Dim xstart As Double
@@ -100,6 +102,7 @@ Partial Public Class graphout
 			height = System.Math.Round(abs(y2 - y1), 0, MidpointRounding.AwayFromZero)
 			rect = New Rectangle(CInt(xstart), CInt(ystart), CInt(wide), CInt(height))
 			gr.DrawRectangle(penBar, rect)
+			penBar.Dispose()
 			
 		End If
 	End Sub
