@@ -60,7 +60,7 @@ Loop1:
                     For ylabeli = 1 To (-yymin) / labelyt
                         xlabel = -ylabeli * labelyt
                         print_on_axis(0, 0, xlabel, Format(xlabel))
-                        hline(0, -xlabel, xinc, -xlabel)
+                        hline(0, xlabel, xinc, xlabel)
                     Next ylabeli
                 End If
 
