@@ -25,10 +25,8 @@ Public Class hSplash
         Dim z As Integer
         CMD = Environment.CommandLine
         If sArgs.Count > 1 Then
-            ' everything after the first space of the raw command line becomes the input file
-            ' name, including any quotes or further arguments
-            z = InStr(CMD, " ")
-            fName = rightx(CMD, Len(CMD) - z)
+            ' the first argument after the program path becomes the input file name
+            fName = sArgs(1)
             CMD = fName
             fileNameInput = fName
         End If
