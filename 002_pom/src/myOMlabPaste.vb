@@ -394,11 +394,11 @@ no:             If InStr(LCase(wOut(0, 1)), "forecast") = 0 And InStr(LCase(wOut
                             Call insertColumn(1)
                             wOut(0, 1) = "Performance Rating"
                         Else 'interchange columns in case performance was not in the first column
-                            ' This moves the last column into column 1 and then drops the empty
-                            ' column left at the end.
+                            ' This moves the Performance column into column 1 and then drops the
+                            ' empty column left in its place.
                             Call insertColumn(1)
-                            Call InterchangeCols(1, wOutJEnd)
-                            wOutJEnd = wOutJEnd - 1
+                            Call InterchangeCols(1, icol + 1)
+                            Call deleteColumn(icol + 1)
                         End If
                     End If
                 End If
@@ -422,7 +422,7 @@ no:             If InStr(LCase(wOut(0, 1)), "forecast") = 0 And InStr(LCase(wOut
                         End If
                         If commaCol > 0 Then
                             wOut(0, commaCol + 1) = wOut(j, com1)
-                            wOutJEnd = wOutJEnd + 1
+                            wOutJEnd = commaCol + 1
                             For i = 1 To inIEnd
                                 com1 = InStr(wOut(i, commaCol), ",")
                                 ' This splits a coordinate pair: (3,7) gives X = 3 and Y = 7. The
@@ -437,6 +437,7 @@ no:             If InStr(LCase(wOut(0, 1)), "forecast") = 0 And InStr(LCase(wOut
                             Call insertColumn(1)
                             wOut(0, 1) = "Weight/Load"
                         End If
+                        If wOut(0, 1) = "" Then wOut(0, 1) = "Weight/Load"
                         wOut(0, 2) = "X"
                         wOut(0, 3) = "Y"
                         wOutJEnd = 3
@@ -500,6 +501,10 @@ no:             If InStr(LCase(wOut(0, 1)), "forecast") = 0 And InStr(LCase(wOut
                         If wOutIEnd <= 2 Then
                             Call Transpose()
                         ElseIf wOutJEnd > 2 Or (wOutJEnd > 1 And nrows = wOutJEnd * wOutIEnd) Then
+                            If wOutJEnd * wOutIEnd > UBound(wOut, 1) Then
+                                MsgBox("The table has too many values to be pasted as a single column.")
+                                Exit Sub
+                            End If
                             ReDim WritableArray(wOutIEnd)
                             For i = 1 To wOutIEnd
                                 WritableArray(i) = wOut(i, 0)
@@ -613,6 +618,8 @@ no:             If InStr(LCase(wOut(0, 1)), "forecast") = 0 And InStr(LCase(wOut
                             noempty = l - index
                             If noempty <> 0 Then
                                 word2 = Right(word2, l - index)
+                            Else
+                                Exit Do
                             End If
                             numofprodcol = numofprodcol + 1
                             If wOutJEnd + numofprodcol > com2 Then
