@@ -116,9 +116,9 @@ Partial Module output23456
                                         .Item(c + 1, rowShown).Value = krm(rowShown + 1, 6 + c)
                                     End If
                                 Next
-                                GoTo skipRow
+                                GoTo nextRow
                             ElseIf rowShown = DrawDeclIOV5.method Then
-                                GoTo skipRow
+                                GoTo nextRow
                             End If
 
                             ' Rows 0 to method-1 hold the summary and row method stays blank,
@@ -157,16 +157,16 @@ Partial Module output23456
 
                         If identation > 0 Then
                             If DrawDeclIOV5.Eldavex = True Then
-                                If lowlevel(r0) = 0 And identation > 1 Then Exit Sub    'r0 is specific to the kth item; does not vary with "for -do" loop. 
+                                If lowlevel(r0) = 0 And identation > 1 Then GoTo nextRow    'r0 is specific to the kth item; does not vary with "for -do" loop. 
                                 ' Net requirements are not shown in this mode. Positions 4 and
                                 ' 5 become 5 (planned receipts) and 6 (planned order
                                 ' releases), which is why mrpRowC(4) is never set here.
                                 If identation = 4 Or identation = 5 Then
                                     identation += 1
                                 ElseIf identation = 4 Then
-                                    Exit Sub
+                                    GoTo nextRow
                                 ElseIf identation = 6 Then
-                                    If (row0 = False) Then GoTo skipRow Else ssRowCellForeColor(Problem, rowShown, 0, 255) : Exit Sub
+                                    If (row0 = False) Then GoTo nextRow Else ssRowCellForeColor(Problem, rowShown, 0, 255) : GoTo nextRow
                                 End If
                             End If
 
@@ -269,6 +269,7 @@ Partial Module output23456
                                 ssRowCellBackColor(Problem, rowShown, c, Drawing.Color.LightGray)
                             Next
                         End If
+nextRow:
                     Next
                 Case "LOT"
                     m = 5 : nc = 5
@@ -280,7 +281,7 @@ Partial Module output23456
                     .Columns(4).Name = "Total cost"
                 Case "STA"
                     m = nrows + 5 : nc = 5
-                    ssCreate(Problem, m, nc - 1)
+                    ssCreate(Problem, m, nc)
 
                     .Columns(1).Name = DrawDeclIOV5.ycname(1)
                     .Columns(2).Name = DrawDeclIOV5.ycname(2)
@@ -381,7 +382,7 @@ Partial Module output23456
                     .Columns(3).Name = "Time left (" & timewordx & ")"
                     .Columns(4).Name = "Ready tasks"
                     If Eldavex = True Then .Columns(4).Name = "Ready work elements"
-                    If Eldavex = False Then .Name = "Balance using " & albtog1(DrawDeclIOV5.method) & " - " & "cycle time equal to " & Str(cyctime) & " " & timeword(yp0) Else .Name = "Balance using " & albtogKRM(DrawDeclIOV5.method) & " - " & "cycle time equal to " & Str(cyctime) & " " & timeword(yp0)
+                    If Eldavex = False Then .Name = "Balance using " & albtog1(DrawDeclIOV5.method) & " - " & "cycle time equal to " & Str(cyctime) & " " & timewordx Else .Name = "Balance using " & albtogKRM(DrawDeclIOV5.method) & " - " & "cycle time equal to " & Str(cyctime) & " " & timewordx
                     ssSetGridSizes(Problem, 1.2, 0, 0)
                     ssAllowInput(Problem, 0)
                     readytoload = True
@@ -408,7 +409,7 @@ Partial Module output23456
                         ' so it must stay after ssSetGridSizes.
                         .Columns(6).Width *= 1.2
                     End If
-                    ssColumnforeColor(Problem, ncolsgame, solClranswer)
+                    ssColumnforeColor(Problem, 6, solClranswer)
 
                 Case "GAM"
                     ssCreate(Problem, nrowsgame + 2, ncolsgame + 1)
@@ -594,7 +595,7 @@ Partial Module output23456
                                 .Columns(2).Name = "Cumulative cost"
                                 ssColumnforeColor(Problem, 2, solClranswer)
                                 .Columns(3).Name = "Activities to crash"
-                                ssColumnforeColor(Problem, 2, solClranswer)
+                                ssColumnforeColor(Problem, 3, solClranswer)
                             Else
 
                                 delta = pstart - pEnd + 1
@@ -622,7 +623,7 @@ Partial Module output23456
                                 .Columns(4).Name = "Indirect costs"
                                 ssColumnforeColor(Problem, 4, solClranswer2)
                                 .Columns(5).Name = "Penalty costs"
-                                ssColumnforeColor(Problem, 4, solClranswer2)
+                                ssColumnforeColor(Problem, 5, solClranswer2)
                                 .Columns(6).Name = "Total project cost"
                                 ssColumnforeColor(Problem, 6, solClranswer)
                             End If
