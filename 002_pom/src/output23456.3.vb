@@ -16,7 +16,7 @@ Partial Module output23456
         Dim jcol, b, cont, temp1 As Object
         Dim timecycall As Object
         Dim volmult As Object
-        Dim ssColor As Object
+        Dim ssColor As Object = Color.LightGray
 
         With output2.Problem
             'add data 
