@@ -91,7 +91,7 @@ Partial Module output23456
 
             Case "TRA"
                 ssCreate(mygrid, tr_listcount, 5)
-                ssSetGridSizes(output4.Problem, 0.0, 0.0, 0)
+                ssSetGridSizes(mygrid, 0.0, 0.0, 0)
                 For i = 1 To mygrid.ColumnCount() - 1
                     ssColumnforeColor(mygrid, i, solClranswer)
                 Next i
