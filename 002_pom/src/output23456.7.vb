@@ -168,7 +168,7 @@ Partial Module output23456
                         End If
                     Next icols
                 Case "ASS"
-                    irow = irows
+                    irow = irows + 1
                     y(0, irows).Value = yrname(irow)
                     For icols = 1 To ncols - 1
                         ' Only the first column with a positive value is shown for each row.
