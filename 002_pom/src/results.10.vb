@@ -24,8 +24,8 @@ Partial Public Class results
 
         ' Slot 0 is never filled, so file names live at indices 1..number_of_files.
         ReDim filenames(1000)
-        ' Any runtime error, including more than 1000 matching files, ends the scan silently, and
-        ' the list keeps what was collected so far.
+        ' Any runtime error ends the scan silently. More than 1000 matching files end the scan
+        ' at 1000, and the list keeps what was collected so far.
         On Error GoTo errHandler
         filenumber = 0
         Me.PreviousTSB.Enabled = False
@@ -37,7 +37,7 @@ Partial Public Class results
         Else
             jjj = Dir(fileLocation & "\*." & LCase(yext), FileAttribute.Normal)
         End If
-        While jjj <> ""
+        While jjj <> "" And filenumber < UBound(filenames)
             filenumber = filenumber + 1
             filenames(filenumber) = jjj
             jjj = Dir()
@@ -118,12 +118,12 @@ errHandler:
         For Each nname In TreeView1.Nodes
             i = nname.getnodecount(True)
             nname.forecolor = Color.Black
+            nname.collapse()
             For j = 0 To i - 1
                 If (nname.nodes.item(j)).text = mName Then
                     nname.nodes.item(j).forecolor = Color.Red
                     nname.expand()
                 Else
-                    nname.collapse()
                     nname.nodes.item(j).forecolor = Color.Black
                 End If
             Next
