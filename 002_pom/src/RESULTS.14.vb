@@ -107,12 +107,14 @@ Partial Public Class results
                         StatusBarLabel2.Text = "Solution Screen"
 
                         startsolve(1)
-                        ' cancel_was_pushed is cleared at the top of case 1 and set only by the
-                        ' "&Cancel" branch, so here it reflects a cancel made during startsolve.
+                        ' cancel_was_pushed is cleared at the top of case 1 and set by the
+                        ' "&Cancel" branch or by a solution error, so here it reflects a cancel
+                        ' made during startsolve or a solve that stopped.
                         If cancel_was_pushed Then
 
                             set_instruction("The CANCEL button was pushed", -1)
                             gosubEndSolve()
+                            toolbarEnable32(5)
 
                         End If
 

@@ -41,6 +41,7 @@ Partial Public Class results
                 ' Decision trees (DEC, submodel 3) are computed by frmDecTree and never use
                 ' output1's solve, resize or Show steps.
                 If yext <> "DEC" Or submodel <> 3 Then
+                    solution_error = False
                     solveCurrentModule()
                     ' In LIN step mode, the first selected column is remembered after solving so
                     ' it can be selected again after the resizing and docking below.
@@ -137,9 +138,9 @@ Partial Public Class results
         End If
         If solution_error = True Then
             cancel_was_pushed = True
+        Else
+            cancel_was_pushed = False
         End If
-
-        cancel_was_pushed = False
         If cancel_was_pushed = True Then Exit Sub
         ' After a full solve, the solve buttons are swapped for checked end-solve buttons. In step
         ' mode, the toolbar stays as it is.
