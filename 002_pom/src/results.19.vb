@@ -80,6 +80,9 @@ Partial Public Class results
                 Next incR
                 nrows = nrows + addonr
                 extraRows += addonr
+                nsp = C - 1 'last column
+                If yext = "AGG" Then nsp = 4
+                If yext = "LOT" Then nsp = 2
                 ' The new blank rows follow the selected run. Example: i = 2, addonr = 3 and
                 ' offsetr = 1 fill indexes 6 to 8.
                 For iend = i + addonr + offsetr To i + 2 * addonr - 1 + offsetr
@@ -135,7 +138,7 @@ Partial Public Class results
         dataform.loadDataGrid()
         ' After the loop, iend is one past its end value. The top run is handled last, so this
         ' selects grid row i + 2*addonr - 1, its last new row.
-        dataform.Problem.CurrentCell = dataform.Problem.Item(0, iend - offsetr - 1)
+        If extraRows > 0 Then dataform.Problem.CurrentCell = dataform.Problem.Item(0, iend - offsetr - 1)
 
     End Sub
 
@@ -166,7 +169,6 @@ Partial Public Class results
             For j1 = 0 To ms.Columns.Count - 1
                 If ms(j1, i).Selected Then
                     cSelected(j1) = True
-                    Exit For
                 End If
             Next j1
         Next i
@@ -362,7 +364,7 @@ L50:
         For jstart = 0 To nrowsold - 1
             If ms(c, jstart).Selected Then
                 j2 = c
-                jend = ncols - stopj
+                jend = ncols
                 For jincC = j2 + 1 To jend
                     ycname(jincC - 1) = ycname(jincC)
                     colnamex(jincC - 1) = colnamex(jincC)
@@ -383,13 +385,14 @@ L50:
     Public Sub CopyToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CopyTSM.Click, copyTSB.Click
         Dim ms As DataGridView
         ' When the chart window is active, its image is copied instead of cells.
-        If LCase(ActiveMdiChild.Name) = "graphout" Then
+        If ActiveMdiChild IsNot Nothing AndAlso LCase(ActiveMdiChild.Name) = "graphout" Then
             Dim bitMap As Bitmap = graphout.GetFormImage()
             Clipboard.SetDataObject(bitMap)
             Exit Sub
         End If
 
         getActiveGrid(ms)
+        If ms Is Nothing Then Exit Sub
 
         If ms.SelectedCells.Count = 1 Then
             Try
