@@ -14,6 +14,7 @@ Partial Public Class results
         Dim s As String
         Dim form As System.Windows.Forms.Form
         form = Me.ActiveMdiChild
+        If form Is Nothing Then Exit Sub
         s = form.Name
         Select Case s
             Case "dataform"
