@@ -379,6 +379,7 @@ SQUeeze_ERROR:
 
     Private Sub ToolStripLabel3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripLabel3.Click
         getActiveGrid(g)
+        If g Is Nothing Then Exit Sub
         FontDialog1.Font = g.font
         FontDialog1.ShowDialog()
         g.font = FontDialog1.Font
