@@ -179,6 +179,7 @@ Partial Public Class results
     Private Sub ToolStripButton1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles copyCellTSB.Click
         Dim ActiveGrid As System.Windows.Forms.DataGridView
         Call getActiveGrid(ActiveGrid)
+        If ActiveGrid Is Nothing Then Exit Sub
         Clipboard.SetDataObject(ActiveGrid.CurrentCell.Value)
     End Sub
     Private Sub NextFileTSB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextFileTSB.Click
