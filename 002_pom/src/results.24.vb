@@ -97,7 +97,9 @@ Partial Public Class results
                         ' Every inner loop resumes at j1 + 1, the row after the last node placed
                         ' at any depth, so the table is read top to bottom in a single pass.
                         j3 = j1 + 1
-                        If DrawDeclIOV5.a(j3, 1) <> 1 Then
+                        If DrawDeclIOV5.a(j3, 1) = 0 Then
+                            Exit For
+                        ElseIf DrawDeclIOV5.a(j3, 1) <> 1 Then
                             j1 = j3
                         Else
                             If Err0 Then
