@@ -120,7 +120,7 @@ Start:
 
                     POMQM5F10item = New System.Windows.Forms.ToolStripMenuItem
                     If col3item <> "-" Then
-                        If col2RowType <> 2.1 Then
+                        If col2RowType <> 2.1F Then
                             AddHandler POMQM5F10item.Click, AddressOf moduleTSM_Click
                             With POMQM5F10item
                                 .Text = col3item
