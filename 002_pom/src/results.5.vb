@@ -31,7 +31,7 @@ Partial Public Class results
         Dim wd As Object
         Dim itemp As Object
         Dim errmsg As String
-        Dim flag32 As Boolean = True
+        Dim flag32 As Boolean = False
         Dim file1 As String
         Dim num As String
         Dim too_many_boxes As Integer
@@ -119,6 +119,7 @@ Partial Public Class results
                         PreviousTSB.Enabled = False
                     End If
                 Else
+                    filenumber = filenumber - 1
                     MsgBox("There are no more files of this type in this directory", MsgBoxStyle.Information, msgTitle)
                     Exit Sub
                 End If
@@ -147,6 +148,7 @@ Partial Public Class results
                         PreviousTSB.Enabled = False
                     End If
                 Else
+                    filenumber = filenumber + 1
                     MsgBox("You are at the first file", MsgBoxStyle.Information, msgTitle)
                     Exit Sub
                 End If
@@ -245,7 +247,7 @@ Partial Public Class results
 
                 fName = last4FilesActual(num)
                 quickmod = True
-                flag32 = True
+                flag32 = False
 
                 For itemp = Len(fName) To 1 Step -1
                     If Mid(fName, itemp, 1) = "\" Or Mid(fName, itemp, 1) = "/" Then
@@ -298,7 +300,7 @@ Partial Public Class results
             Case "id_editdata", "id_endsolve", "id_editdectree"
                 closingSolutions = True
                 output1.Visible = False
-                output1.Visible = False
+                output2.Visible = False
                 output3.Visible = False
                 output4.Visible = False
                 output5.Visible = False
@@ -424,9 +426,11 @@ OpenFile:
                 CMDialog1.Multiselect = False
 
                 response = CMDialog1.ShowDialog
+                StatusBarLabel2.Text = filters
                 If response = MsgBoxResult.Cancel Then Exit Sub
                 fName = CMDialog1.FileName
                 fileLocation = getfolder(fName)
+                flag32 = True
                 If fName <> "" Then
                     Me.Text = Progname & " - " & fName
                 End If
