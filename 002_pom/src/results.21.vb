@@ -240,7 +240,7 @@ getfoldererror:
                 MsgBox(ErrorToString())
 getfolderdone:
                 fname = SaveFileDialog1.FileName
-                fi = InStr(fname, ".")
+                fi = InStr(System.IO.Path.GetFileName(fname), ".")
                 ' Without a dot the extension is added and an existing file must be confirmed; No
                 ' reopens the dialog at ProcBegin.
                 If fi = 0 Then

@@ -101,18 +101,21 @@ SaveItStart:
                 SaveFileDialog1.Title = "Save File/Problem"
                 savestatus1 = StatusBarLabel2.Text
                 StatusBarLabel2.Text = "Save File Dialog Screen"
-                SaveFileDialog1.ShowDialog()
+                If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                    StatusBarLabel2.Text = savestatus1
+                    fileWasSaved = False
+                    Exit Sub
+                End If
                 fileWasSaved = True
-                fileLocation = System.IO.Path.GetDirectoryName(CMDialog1.FileName)
-                If CurDir() <> fileLocation Then
-                    fileLocation = CurDir()
+                If fileLocation <> System.IO.Path.GetDirectoryName(SaveFileDialog1.FileName) Then
+                    fileLocation = System.IO.Path.GetDirectoryName(SaveFileDialog1.FileName)
                     Dim sec As String = "File Location"
                     INIputstring(sec, "Data Directory", fileLocation)
                     set_nextFile()
                 End If
 
                 fName = SaveFileDialog1.FileName
-                off2 = InStr(fName, ".")
+                off2 = InStr(System.IO.Path.GetFileName(fName), ".")
                 dectemp = LCase(yext2)
                 If off2 = 0 Then
                     fName = fName & "." & LCase(dectemp)
