@@ -57,6 +57,7 @@ Partial Public Class results
         ' annotation empty.
         If iSetType = 1 Then
             annotation = ""
+            AnnotationText.Text = ""
             Frame1.Visible = False
         End If
 
@@ -1093,6 +1094,7 @@ resubset1:
         End If
         ' k is reused as the export flag. It is on for the listed modules and off for SIM and GOA,
         ' then turned off for the submodels below.
+        k = False
         Select Case yext
             Case "FAC", "AGG", "ASS", "BAL", "BRE", "CAP", "DEC", "FOR", "GAM", "INT", "MIX", "INV", "JOB", "LEA", "LIN", "LOC", "LOT", "MAR", "MAT", "NET", "LAY", "PRO", "QUA", "TRA", "STA", "WOR", "PRD", "REL", "WAI"
 
