@@ -51,7 +51,7 @@ Partial Public Class results
         handleFiles32("", mode)
         ' A mode changed away from 25 by handleFiles32 ends the switch here.
         If mode <> 25 Then GoTo endClick
-        If UCase(mName.PadLeft(3)) = "EXI" Then
+        If UCase(leftx(mName, 3)) = "EXI" Then
             handleFiles32("id_exit", 0) : GoTo endClick
         End If
 
