@@ -16,7 +16,7 @@ Partial Module solvePOM
         Dim i, j, i1, j1, j2, i6, j6 As Object
         Dim b, c, d, e, g, k, l, o, p, q, w, y As Object
         Dim aa, ac, ad, fmt, mflag, rowend, wd, bt, unit2, delta, reduction, jlast, s As Object
-        Dim m, n As Integer
+        Static m, n As Integer
         Dim tt, vb, cl, ire, zd, m2, n2, m3, m4, n4, zk, jk, yrial As Integer
         Dim irow, icol, jcol, ii, i2, i8 As Integer
         Dim unde As String
@@ -650,7 +650,7 @@ GET0:
 
 51:     'UPDATE TRANSPORTATION QUANTITIES 
         'FIND A NEGATIVE ARC
-        delta = 33554432.0
+        delta = 1.0E+30
 
         ' delta is the smallest shipment among minus cells, because moving more would drive one of
         ' them negative.
@@ -782,7 +782,7 @@ GET0:
             gridsheet.Columns.Item(nrows + 2).Name = "Capacity"
         End If
         fmt = "$#,##0.00"
-        If unit2 = Int(unit2) Then fmt = "$#,##0"
+        If trans_cost = Int(trans_cost) Then fmt = "$#,##0"
         gridsheet.Columns.Item(0).Name = "Optimal cost = " & vbCr & CStr(Format(trans_cost, fmt))
         For i8 = 0 To gridsheet.RowCount - 1
 
