@@ -2,6 +2,10 @@ Partial Module solvePOM
     Private Function INVnormaldist(ByVal serviceLevel) As Single
         Dim NORM, NORMl, a, Ntemp, Ncum, Nt, Nt4, ki, i
         Dim k%
+        If serviceLevel < 50 Then
+            INVnormaldist = -INVnormaldist(100 - serviceLevel)
+            Exit Function
+        End If
         ki = 0
         NORMl = (4 - 0) / 400
         ' z steps by 0.01 up to 4, so results have two decimals.
@@ -28,6 +32,7 @@ Partial Module solvePOM
                 End If
             End If
         Next
+        INVnormaldist = k / 100
     End Function
 
 End Module
