@@ -925,7 +925,7 @@ stageFound:
 
         If submodel = 2 Then
             For j = 3 To 5
-                Problem.Columns.Item(j).Visible = False
+                Problem.Columns.Item(j).Visible = True
             Next
         End If
 
@@ -1071,7 +1071,7 @@ stageFound:
                 If submodel = 3 Then
                     If Not Krajewski Then
                         ssRowCellForeColor(Problem, incis, 7, solClranswer)
-                        Problem(6, incis).Value = hFrmt(projtime)
+                        Problem(7, incis).Value = hFrmt(projtime)
                     Else
                         ssRowCellForeColor(Problem, incis, 11, solClranswer)
                         Problem(7, incis).Value = hFrmt(krmCrashProjTime)
