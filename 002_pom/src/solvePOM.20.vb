@@ -281,7 +281,7 @@ input_tra_start:
             Exit Sub
 
         End If
-        If ABPOMQM5.xtrans(enterrow, entercol) > 0 Then
+        If ABPOMQM5.xtrans(enterrow, entercol) >= 0 Then
             MsgBox("This cell has a shipment. Select a different cell")
             Exit Sub
         End If
@@ -710,7 +710,7 @@ addcolumnnext:
 ' Theta is the smallest shipment on a minus cell. On a tie the first such cell along the loop is
 ' the one that leaves.
 getloke:
-        transtarts = 33554432.0
+        transtarts = 1.0E+30
         For cc = 1 To k
             If msin(cc) <= 0 Then
                 irow = iR(cc)
