@@ -44,6 +44,7 @@ Partial Module solvePOM
         cycfracx = albsum2 / cyctime
 
         'find minimum number of stations
+        basealgnum = method
         If cycfracx > 32767 Then
             nstinex = -1
         Else
@@ -269,7 +270,7 @@ label0:
 
                 ' alb_minslack ends as the smallest idle time among the stations used.
                 alb_minslack = 1.0E+30
-                For i = 1 To numsta
+                For i = 1 To Math.Min(numsta, nrows)
                     elapsedwork = cyctime - time_in_station(i)
                     If elapsedwork < alb_minslack Then alb_minslack = elapsedwork
                     ' A station with exactly zero idle time skips setting multiple_solutions.
@@ -484,8 +485,9 @@ label01:
         'checks for number of slack time
 
 
+        multiple_solutions = False
         alb_minslack = 1.0E+30
-        For i = 1 To numsta
+        For i = 1 To Math.Min(numsta, nrows)
             elapsedwork = cyctime - time_in_station(i)
             If elapsedwork < alb_minslack Then alb_minslack = elapsedwork
             If elapsedwork = 0 Then GoTo label11
@@ -542,9 +544,9 @@ label11:    'outputs the number of stations
         End If
         '3/28/2013
         If Not Krajewski Then
-            Problem.Name = "Balance using " & albtog1(method) & " - cycle time equal to " & Str(cyctime) & " " & timeword(tint)
+            Problem.Name = "Balance using " & albtog1(method) & " - cycle time equal to " & Str(cyctime) & " " & timewordx
         Else
-            Problem.Name = "Balance using " & albtogKRM(method) & " - cycle time equal to " & Str(cyctime) & " " & timeword(tint)
+            Problem.Name = "Balance using " & albtogKRM(method) & " - cycle time equal to " & Str(cyctime) & " " & timewordx
         End If
         If booknumber = 2 Then
             Problem.Columns(5).Name = "Assgnd stat work time"
