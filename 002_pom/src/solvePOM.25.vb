@@ -18,7 +18,7 @@ Partial Module solvePOM
         Dim k As Object
         Dim rowsNeeded As Object
         Dim grid As DataGridView
-        Dim total As Integer
+        Dim total As Double
         Dim salesSum As Single
         Dim contribSum As Single
         Dim pctSum As Single
