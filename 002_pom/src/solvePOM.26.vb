@@ -30,7 +30,7 @@ Partial Module solvePOM
                             End If
                         Next J
                         'Average time
-                        a(i, (ncols + 1)) = stempAvgtime / inum
+                        a(i, (ncols + 1)) = If(inum > 0, stempAvgtime / inum, 0.0#)
                         average = a(i, (ncols + 1))
                         stemp2 = 0.0#
                         inum = 0
@@ -445,7 +445,7 @@ Partial Module solvePOM
                                     Call ssRowCellForeColor(.Problem, j, col, solClranswer2)
                                 End If
                                 If a(i, col) > 0 Then
-                                    .Problem.Item(col, j).Value = hFrmt(CSng(Str(a(i, col))))
+                                    .Problem.Item(col, j).Value = hFrmt(CSng(a(i, col)))
                                 End If
                             Next col
                             If i = nrows + 1 Then
