@@ -130,7 +130,7 @@ Partial Module solvePOM
 					' The extra row is the IRR line shown above the yearly rows.
 					If method = 2 Then scrnum = scrnum + 1
 					ssCreate(output1.Problem, scrnum, nprv) ' change number of rows
-					.Name = yptitle
+					output1.lblTitle.Text = yptitle
 					nfact = 1
 					For i = 1 To ncols
 						.Columns(i).Name = ycname(i)
@@ -251,8 +251,8 @@ Partial Module solvePOM
 					lb = 0 ' the value must be greater than lowerbound 
 					ub = 1
 					' Bisection keeps lb < root <= ub: a negative net means the rate is too high,
-					' so the upper bound moves down. The tolerance check is the only way out of
-					' this loop, and 0.01 is in the same units as the cash flows.
+					' so the upper bound moves down. The loop ends when the tolerance is met or
+					' the interval can no longer be halved, and 0.01 is in the same units as the cash flows.
 					Do
 						xmid = (lb + ub) / 2
 
@@ -265,7 +265,7 @@ Partial Module solvePOM
 						sumpvoutf = 0
 						sumpvnet = 0
 						' Each probe overwrites the discounted columns and the totals row, so the
-						' grid ends up showing the table at the rate that met the tolerance.
+						' grid ends up showing the table at the rate where the search stopped.
 						For j = 0 To nrows
 							pvfact = 1 / (1 + value1) ^ (j)
 							a(j, ncols + 1) = pvfact 'for j = 0 -->  n
@@ -289,7 +289,7 @@ Partial Module solvePOM
 						a(nrows + 1, ncols + 2) = sumpv
 						a(nrows + 1, ncols + 3) = sumpvoutf
 						a(nrows + 1, ncols + 4) = sumpvnet
-						If Abs(sumpvnet) <= 0.01 Then
+						If Abs(sumpvnet) <= 0.01 Or xmid = lb Or xmid = ub Then
 							results.scrollTexts1.Value = CDec(xmid)
 							value1 = xmid
 							' Jumping to ShowResults skips the grid sizing and input lock below,
