@@ -12,6 +12,7 @@ Partial Module solvePOM
 
             ReDim qlot(nrows + qlotConstant) 'set order quantity array
             ReDim orderReceipt(nrows)
+            lead_time = a(3, 0)
             ReDim orderRelease(nrows - lead_time)
 
             For i = 1 To nrows
