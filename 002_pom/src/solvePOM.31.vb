@@ -70,11 +70,11 @@ Partial Module solvePOM
 
         Next i
         nitems = nrows
-        ' Counts the distinct trimmed names, which sets the first dimension of xmrptab.
+        ' Counts the distinct names, ignoring case and outer spaces, which sets the first dimension of xmrptab.
         For iitem = 2 To nrows
-            s1 = Trim(yrname(iitem))
+            s1 = UCase(Trim(yrname(iitem)))
             For k = 1 To iitem - 1
-                If s1 = Trim(yrname(k)) Then
+                If s1 = UCase(Trim(yrname(k))) Then
                     nitems = nitems - 1
 
                     Exit For
@@ -140,13 +140,13 @@ Partial Module solvePOM
             If a(i, 1) = 0 Then
                 iitem = itable(i)
                 For j = 1 To nPds
-                    xmrptab(iitem, 1, j) = a(i, j + 6)
+                    xmrptab(iitem, 1, j) = xmrptab(iitem, 1, j) + a(i, j + 6)
                 Next j
             Else
                 iitem = itable(i)
                 For j = 1 To nPds
                     If a(i, j + 6) < 0 Then
-                        xmrptab(iitem, 1, j) = -a(i, j + 6)
+                        xmrptab(iitem, 1, j) = xmrptab(iitem, 1, j) - a(i, j + 6)
                     End If
                 Next j
             End If
@@ -213,7 +213,7 @@ Partial Module solvePOM
                         xmrptab(iitem, 2, jPeriod + 1) = xmrptab(iitem, 2, jPeriod + 1) + slack
                     End If
                     If k >= 0 Then
-                        xmrptab(iitem, 6, k) = stock
+                        xmrptab(iitem, 6, k) = xmrptab(iitem, 6, k) + stock
                         xmrptab(iitem, 5, jPeriod) = stock
                     End If
 

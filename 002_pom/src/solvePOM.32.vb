@@ -71,12 +71,12 @@ Partial Module solvePOM
         Next row
 
         nitems = nrows
-        ' Counts distinct trimmed names, with case kept here. For example, names A, B, A give 3 -
+        ' Counts distinct names, ignoring case and outer spaces. For example, names A, B, A give 3 -
         ' 1 = 2.
         For col = 2 To nrows
-            itemnum = Trim(yrname(col))
+            itemnum = UCase(Trim(yrname(col)))
             For row = 1 To col - 1
-                If itemnum = Trim(yrname(row)) Then
+                If itemnum = UCase(Trim(yrname(row))) Then
                     nitems = nitems - 1
                     Exit For
                 End If
@@ -147,7 +147,7 @@ Partial Module solvePOM
             If a(k, 1) = 0 Then
                 item = itable(k)
                 For j = 1 To nPds
-                    xmrptab(item, 1, j) = a(k, j + p1)
+                    xmrptab(item, 1, j) = xmrptab(item, 1, j) + a(k, j + p1)
                 Next j
             End If
         Next k
