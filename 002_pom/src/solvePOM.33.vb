@@ -454,7 +454,7 @@ Partial Module solvePOM
                             ' tempvar_sq is reused as the running frequency count, and countstep2
                             ' holds the lower middle value.
                             tempvar_sq = 0
-                            countstep2 = 0
+                            countstep2 = Nothing
                             ' Each pass takes the smallest unvisited value with a positive
                             ' frequency, marks it in nPrec and adds its frequency to the running
                             ' count. The walk stops once the count passes loc_median. If an even
@@ -477,7 +477,7 @@ Partial Module solvePOM
                                 tempvar_sq = tempvar_sq + a(loc_minr, 2)
                                 If tempvar_sq < loc_median Then
 
-                                ElseIf (tempvar_sq >= loc_median And countsum Mod 2 > 0) Or (tempvar_sq > loc_median And countstep2 = 0) Then
+                                ElseIf (tempvar_sq >= loc_median And countsum Mod 2 > 0) Or (tempvar_sq > loc_median And countstep2 Is Nothing) Then
                                     statMedian = a(loc_minr, 1)
                                     Exit Do
                                 ElseIf tempvar_sq = loc_median And countsum Mod 2 = 0 Then
@@ -666,15 +666,15 @@ Partial Module solvePOM
                         ' Here a(3,1) is the right-tail area. The search steps one table entry at
                         ' a time to the first z whose left area reaches 1 - D0.
                         P0 = 1 - D0
-                        Z_counter = -4000
-                        Do While NormalCumtab2(Z_counter) < P0
+                        Z_counter = -3999
+                        Do While NormalCumtab2(Z_counter + 4000) < P0
                             Z_counter = Z_counter + 1
                         Loop
 
                         Z_value = Z_counter / 1000
                         ' Linear interpolation between the two table entries that bracket P0
                         ' refines z below the 0.001 step.
-                        step10 = (P0 - NormalCumtab2(Z_counter - 1)) / (NormalCumtab2(Z_counter) - NormalCumtab2(Z_counter - 1))
+                        step10 = (P0 - NormalCumtab2(Z_counter + 3999)) / (NormalCumtab2(Z_counter + 4000) - NormalCumtab2(Z_counter + 3999))
                         Z_value = (Z_counter - 1) / 1000 + step10 * 0.001
 
                         valueL = mu + sigma * Z_value
@@ -807,7 +807,7 @@ Partial Module solvePOM
                                 If results.optscale0.Checked Then
                                     objSheet(0, i).Value = "Probability to the right of the cutoff"
                                     ssRowCellForeColor(objSheet,i,1,solClranswer)
-                                    objSheet(1, i).Value = prob_center
+                                    objSheet(1, i).Value = If(prob_right <> "", prob_right, prob_center)
 
                                 Else
                                     objSheet(0, i).Value = "Probability in the center"
