@@ -101,8 +101,9 @@ Partial Module solvePOM
                 fixDiff = betot(i - 1, 1) - betot(j - 1, 1)
                 varDiff = betot(i - 1, 2) - betot(j - 1, 2)
                 ' Volume where both totals are equal: (Fj - Fi) / (Vi - Vj). For example,
-                ' fixed 1000 vs 2000 and variable 5 vs 3 give 1000 / 2 = 500 units.
-                sum = (-fixDiff) / varDiff
+                ' fixed 1000 vs 2000 and variable 5 vs 3 give 1000 / 2 = 500 units. Parallel
+                ' cost lines never cross, so the division is skipped for them.
+                If varDiff = 0 Then sum = 0 : besolution_type(beCount) = 1 Else sum = (-fixDiff) / varDiff
                 ' Only large volumes are rounded to whole units; smaller ones keep their
                 ' fraction.
                 If sum > 10000 Then

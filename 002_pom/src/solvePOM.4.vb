@@ -78,7 +78,7 @@ Partial Module solvePOM
                     rb = betot(j, 1) - betot(i, 1) 'subtract the intercepts to get rb
                     rc = betot(j, 2) - betot(i, 2) 'subtract the slopes
                     ' Parallel cost lines never cross, so the division is skipped for them.
-                    If rc = 0 Then GoTo line2 'if both slopes the same then the answer is none
+                    If rc = 0 Then PV = 0 : dollarValue = 0 : besolution_type(beCount) = 1 : GoTo line2 'if both slopes the same then the answer is none
                     ' Solving fixed_j + var_j*x = fixed_i + var_i*x gives x = -rb/rc. Example:
                     ' j has 1000 fixed and 5 per unit, i has 2000 and 3. Then rb = -1000, rc =
                     ' 2 and x = 500 units, where both cost 3500.
