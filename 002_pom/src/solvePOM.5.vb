@@ -118,7 +118,7 @@ Partial Module solvePOM
 
 
         If (submodel = 3) Then
-            For r = 1 To nrows : bcpm(r) = 0 : Next r
+            For r = 1 To cd : bcpm(r) = 0 : Next r
             projtime = 0
             j = 7
             n = 2
@@ -187,15 +187,15 @@ Partial Module solvePOM
             h = h + 1
         Next r
         p = o
-        ' One row for each whole period between pstart and pend. For example, 20 down to 16 gives
-        ' 5 rows.
-        ReDim crashanswers(pstart - pend + 1, nrows + 1 + 1)
+        ' One row for each whole period between pstart and pend, plus one for a fractional last
+        ' step. For example, 20 down to 16 gives 5 rows.
+        ReDim crashanswers(pstart - pend + 2, nrows + 1 + 1)
         q = 0
         ' Solves one LP per target time, from the normal length down to the crash length.
         ' Resetting o to p makes each pass overwrite the same start rows. Each result goes in row
         ' q of crashanswers.
-        For w = pstart To pend Step -1
-            q = q + 1
+        w = pstart
+4530:       q = q + 1
             o = p
             For r = 1 To nNodes
                 If startFlag(r) = 1 Then
@@ -236,7 +236,11 @@ Partial Module solvePOM
                 a(nrows + 1, 8) = a(nrows + 1, 8) + a(t, 8)
             Next t
             crashanswers(q, nrows + 1) = dlp(0, var)
-        Next w
+            If (w <> pend) Then
+                w = w - 1
+                If w < pend Then w = pend
+                GoTo 4530
+            End If
         ' The totals row holds the cost of the last LP, which is the one at the shortest time.
         a(nrows + 1, 12) = dlp(0, var)
         pcrash = projtime
@@ -621,7 +625,7 @@ Partial Module solvePOM
             End If
             If (submodel = 2) Then
                 For t = 3 To 5
-                    .Columns(t).Visible = False
+                    .Columns(t).Visible = True
                 Next t
             End If
             If (submodel <> 3) Then
