@@ -403,7 +403,7 @@ Partial Module solvePOM
                         End If
                     Else
                         h(0, i).Value = "Optimal Value (Z)"
-                        h(2, i).Value = hFrmt(abs(CSng(-dlp(0, var))))
+                        If minmaxtog = 1 Then h(2, i).Value = hFrmt(-dlp(0, var)) Else h(2, i).Value = hFrmt(dlp(0, var))
                     End If
 
                 End If
