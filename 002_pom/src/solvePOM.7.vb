@@ -116,7 +116,7 @@ Key:            krmErrorStart = Val(InputBox("If you would like to set the time 
             Next col
         Next i
         a(jx, 1) = a(imx, 1) / nrows 'calculate averages
-        a(jx, 2) = a(jx, 1) / nrows 'calculate averages
+        a(jx, 2) = a(imx, 2) / nrows 'calculate averages
 
         Select Case method
             Case 7
@@ -1009,7 +1009,7 @@ forOutputSeasonal:
                 ' Example: 4 seasons, year 2, season 3 reads data row 7.
                 iy = (col - 1) * nSeasons + i
                 krmDecomp(i, col, 1) = a(iy, 1)
-                Dsum(i) = Dsum(i) + a(iy, i)
+                Dsum(i) = Dsum(i) + a(iy, 1)
             Next col
             smrt1(i) = Dsum(i) / nyears
         Next i
@@ -1030,10 +1030,10 @@ forOutputSeasonal:
         If Krajewski Then
             ' Annual trend = (last-year total - first-year total) / (nyears - 1). Example: totals
             ' 400 and 480 over 3 years give 40, so the forecast is 520.
-            krmTrend = (krmDecomp(nSeasons + 1, nyears, 1) - krmDecomp(nSeasons + 1, 1, 1)) / (nyears - 1)
+            krmTrend = If(nyears > 1, (krmDecomp(nSeasons + 1, nyears, 1) - krmDecomp(nSeasons + 1, 1, 1)) / (nyears - 1), 0)
             krmFore = krmTrend + krmDecomp(nSeasons + 1, nyears, 1)
         Else
-            krmFore = Str(results.cycletext4.Text)
+            krmFore = Val(results.cycletext4.Text)
         End If
 
         ReDim sfactor(nSeasons)
