@@ -159,7 +159,7 @@ Partial Module solvePOM
                 ' compute nice sum
                 a(i - 1, jErrDif) = a(i - 1, jErrDif) + a(ii, jErrDif)
             Next ii
-            stderr = sqr(a(i - 1, jErrDif) / denom)
+            If denom > 0 Then stderr = sqr(a(i - 1, jErrDif) / denom)
         End If
 
     End Sub
