@@ -102,7 +102,7 @@ Partial Module solvePOM
                                 .Item(col, rownum).value = hFrmt(xmrptab(tbl, k, col - 1))
                                 ' A scheduled receipt is flagged when the preceding on-hand
                                 ' already covers this gross requirement plus safety stock.
-                                If k = 3 And Krajewski AndAlso xmrptab(tbl, 2, col - 2) >= xmrptab(tbl, 1, col - 1) + a(item, 6) Then
+                                If k = 3 And Krajewski AndAlso xmrptab(tbl, 2, col - 1) >= xmrptab(tbl, 1, col - 1) + a(item, 6) Then
                                     ssRowCellForeColor(output1.Problem, rownum, col, 255)
                                     oCellF = True
                                 End If
