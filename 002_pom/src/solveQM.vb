@@ -365,6 +365,7 @@ showresults:
         report1.Visible = True
         report1.Refresh()
         solution_value = bestinteger
+        If Not isnoninteger Then Exit Sub
         Dim rownumb As Integer
         ' One grid row per variable, then a final row for the objective; in a MIX problem column 1
         ' shows the type and the value moves to column 2.
@@ -1107,9 +1108,9 @@ nextMinPlus:
                 End If
                 startnode = CInt(DrawDeclIOV5.value1)
 
-                ' skip is only 0 or -1, so this test is true only for a start node that appears in
-                ' no arc.
-                If (Not skip(startnode)) <> 0 Then
+                ' skip is only 0 or -1, so this test is true for a start node above maxnode or one
+                ' that appears in no arc.
+                If startnode > maxnode OrElse (Not skip(startnode)) <> 0 Then
                     ' start node not in network: use the first node
                     For i = 0 To maxnode
                         If (skip(i) <> 0) Then GoTo nextxyz
@@ -1298,7 +1299,7 @@ nextBranch:
 
                 '       if bad start node then use the first node
                 startnode = CInt(DrawDeclIOV5.value1)
-                If (Not skip(startnode)) <> 0 Then
+                If startnode > maxnode OrElse (Not skip(startnode)) <> 0 Then
                     For i = 0 To maxnode
                         If (skip(i) <> 0) Then GoTo errof
                     Next
@@ -1551,7 +1552,7 @@ findir:
 
                 Case 2
                     ' shortest path
-                    If (distance(CInt(DrawDeclIOV5.value1), CInt(DrawDeclIOV5.value2)) < 1.0E+30) Then
+                    If (distance(startnode, terminal) < 1.0E+30) Then
                         i = CInt(routex(rownumb + 1, 1))
 
                         report1.Item(0, rownumb).Value = yrname(i)
@@ -1709,7 +1710,7 @@ findir:
         If (real_constraint <> 0) Then rownum = rownum + 1
         ' The grid covers goal and priority rows (plus the hard-constraint row when there is one)
         ' by variables, d-, d+ and RHS.
-        ssCreate(report1, rownum - 1, ncols - 6 + (2 * nrows) + 1 + 1)
+        ssCreate(report1, rownum, ncols - 6 + (2 * nrows) + 1 + 1)
         For j = 1 To report1.ColumnCount - 2
             report1.Columns(j).Name = ycn(j)
         Next
