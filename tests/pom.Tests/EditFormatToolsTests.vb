@@ -31,6 +31,19 @@ Public Class EditFormatToolsTests
                    Assert.Equal({"2", "3", "0", "4"}, Column(1))
                    Assert.Equal(4, nrows)
                    Assert.Equal(4.0, CDbl(a(4, 1)))
+                   SelectRows(4)   ' the last row: the new row after it starts blank
+                   main.InsertRowsTSM.PerformClick()
+                   Assert.Equal({"2", "3", "0", "4", "0"}, Column(1))
+                   ' Destinations 1 and 2 deleted in one go: Destination 3 and the supplies move left.
+                   dataHasBeenModified = False   ' as after a save
+                   NewProblem("Transportation", "", 2, 3)
+                   Enter({1, 2, 3, 10}, {4, 5, 6, 20}, {7, 8, 15})
+                   dataform.Problem.ClearSelection()
+                   dataform.Problem.Item(1, 1).Selected = True
+                   dataform.Problem.Item(2, 1).Selected = True
+                   main.DeleteColumnsTSM.PerformClick()
+                   Assert.Equal({"3", "6", "15"}, Column(1))
+                   Assert.Equal({"10", "20"}, Column(2).Take(2))
                End Sub)
     End Sub
 
@@ -87,6 +100,8 @@ Public Class EditFormatToolsTests
                    Assert.Equal("", Trim(Column(1)(1)))
                    main.ZEROESTSM.PerformClick()
                    Assert.Equal("0", Column(1)(1))
+                   Enter({"1,234,567"})   ' both thousands separators are dropped
+                   Assert.Equal(1234567.0, CDbl(a(1, 1)))
                End Sub)
     End Sub
 

@@ -193,6 +193,12 @@ Public Class FilesTests
                    main.PreviousTSB.PerformClick()
                    Assert.Equal(Of Object)({"b.for", 98.0}, {Path.GetFileName(fName), a(1, 1)})
                    Assert.Empty(Ui.Messages)
+                   main.NextFileTSB.PerformClick()   ' c.for, the last
+                   main.CLOSETSM.PerformClick()      ' Close turns Next back on
+                   main.NextFileTSB.PerformClick()
+                   Assert.EndsWith(": There are no more files of this type in this directory", Assert.Single(Ui.Messages))
+                   main.PreviousTSB.PerformClick()   ' the one before the last
+                   Assert.Equal(Of Object)({"b.for", 98.0}, {Path.GetFileName(fName), a(1, 1)})
                End Sub)
     End Sub
 
@@ -279,7 +285,7 @@ Public Class FilesTests
                    main.SaveTSM.PerformClick()
                    main.CLOSETSM.PerformClick()
                    Try
-                       fileNameInput = """" & Path.Combine(folder, "start.for") & """"   ' as the splash leaves the command line
+                       fileNameInput = """" & Path.Combine(folder, "start.for") & """"   ' quoted, as a shell may hand it on; Load strips the quotes
                        ' Load and then VisibleChanged, as the window's first Show raises them at a start.
                        For Each handler In {"OnLoad", "OnVisibleChanged"}
                            GetType(Form).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {EventArgs.Empty})

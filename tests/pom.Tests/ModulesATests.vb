@@ -141,6 +141,19 @@ Public Class ModulesATests
                    Assert.Equal("C", CStr(output1.Problem.Item(1, 2).Value))
                    Assert.Equal("77.78%", Shown("Efficiency", 1, output1.Problem))
                    Assert.Equal("5", Shown("Cycle time", 1, Window(2)))
+                   ' Task 9 renamed to A repeats task 1's name; the grid has only 8 columns.
+                   dataHasBeenModified = False   ' as after a save
+                   NewProblem("Assembly Line Balancing", "", 9)
+                   EnterFrom(0, {1}, {1}, {1}, {1}, {1}, {1}, {1}, {1}, {1})
+                   dataform.Problem.CurrentCell = dataform.Problem.Item(0, 8)
+                   dataform.cellhasbeenmodified = True
+                   dataform.Problem.CurrentCell.Value = "A"
+                   dataform.cellhasbeenmodified = False
+                   main.ExtraOpts1.Checked = True
+                   main.Cycletext2.Text = "6"
+                   Solve()
+                   Assert.Contains(Messages, Function(m) m.Contains("Two branches have the same name - A."))
+                   Assert.DoesNotContain(Messages, Function(m) m.StartsWith("Problem inside routine"))
                End Sub)
     End Sub
 
@@ -157,6 +170,12 @@ Public Class ModulesATests
                    Assert.Equal("3500", Shown("Option 1 vs. Option 2", 2, output1.Problem))
                    Assert.Equal("666.67", Shown("Option 1 vs. Option 3", 1, output1.Problem))
                    Assert.Equal("4400", Shown("Total Costs", 3, output1.Problem))
+                   ' Options 2 and 3 both cost 2000 + 3x: one line, no crossover point of its own.
+                   main.EDITDATAtsm.PerformClick()
+                   EnterFrom(1, {Nothing, 1000, 2000, 2000}, {Nothing, 5, 3, 3})
+                   Solve()
+                   Assert.Equal("500", Shown("Option 1 vs. Option 3", 1, output1.Problem))
+                   Assert.Equal("NONE", Shown("Option 2 vs. Option 3", 1, output1.Problem))
                End Sub)
     End Sub
 
@@ -185,6 +204,13 @@ Public Class ModulesATests
                    ' Contributions .4 and .5 on equal sales: 900 / .45.
                    Assert.Equal(".45", CStr(output1.Problem.Item(8, 2).Value))
                    Assert.Equal(2000, CDbl(Shown("Breakeven point", 1, output1.Problem)), 3)
+                   ' Sales of 2.5 * 3 = 7.5 each, shares .5, contributions .4 and .6: 100 / .5.
+                   main.EDITDATAtsm.PerformClick()
+                   EnterFrom(0, {2.5, 1.5, 3}, {2.5, 1, 3})
+                   main.scrollTexts1.Value = 100
+                   Solve()
+                   Assert.Equal(".5", CStr(output1.Problem.Item(8, 2).Value))
+                   Assert.Equal(200, CDbl(Shown("Breakeven point", 1, output1.Problem)), 3)
                End Sub)
     End Sub
 
@@ -291,6 +317,14 @@ Public Class ModulesATests
                    Assert.Equal("5", Shown("Weighted Ave (COG)", 5, output1.Problem))
                    Assert.Equal("7.07", Shown("Location 1", 2, Window(2)))
                    Assert.Equal("15", Shown("Location 1", 3, Window(3)))
+                   ' Locations 2 and 3 both cost 2000 + 3x: one line, no crossover point of its own.
+                   dataHasBeenModified = False   ' as after a save
+                   NewProblem("Location", "Locational Cost-volume Analysis", 2, 3)
+                   Enter({1000, 2000, 2000}, {5, 3, 3})
+                   Solve()
+                   Assert.Equal("500", Shown("Location 1 vs. Location 3", 1, output1.Problem))
+                   Assert.Equal("NONE", Shown("Location 2 vs. Location 3", 1, output1.Problem))
+                   Assert.Null(Shown("Location 2 vs. Location 3", 2, output1.Problem))
                End Sub)
     End Sub
 

@@ -77,6 +77,15 @@ Public Class ModulesBTests
                    Assert.Equal("8.67", Beside("AVERAGE", output1.Problem, 8))
                    Assert.Equal("1.33", Beside("AVERAGE", output1.Problem, 10))
                    Assert.Equal("12.67", Beside("LPT", Window(3), 2))
+                   ' Starting on day 5, the jobs end on days 6, 12 and 20; job 3, received on day 2,
+                   ' is in the shop days 2 to 20, 19 days: flow times 12, 6 and 19.
+                   Dim main = pom.My.MyProject.Forms.results
+                   main.EDITDATAtsm.PerformClick()
+                   main.scrollTexts1.Value = 5
+                   EnterFrom(2, {2})
+                   Solve()
+                   Assert.Equal("19", Shown("Job 3", 8))
+                   Assert.Equal("12.33", Beside("AVERAGE", output1.Problem, 8))
                End Sub)
     End Sub
 
@@ -255,6 +264,20 @@ Public Class ModulesBTests
                    Assert.Equal("10", CStr(grid.Item(4, 6).Value))
                    Assert.Equal("15", CStr(grid.Item(4, 11).Value))
                    Assert.Equal("15", CStr(grid.Item(2, 13).Value))
+                   ' Two order lines for the same end item, 10 each in period 4: one table
+                   ' whose gross requirement is 10 + 10.
+                   dataHasBeenModified = False   ' as after a save
+                   NewProblem("Material Requirements Planning", "", 2, 4)
+                   For r = 0 To 1
+                       dataform.Problem.CurrentCell = dataform.Problem.Item(0, r)
+                       dataform.cellhasbeenmodified = True
+                       dataform.Problem.CurrentCell.Value = "Table"
+                   Next
+                   dataform.cellhasbeenmodified = False
+                   EnterFrom(0, {0, 1, 1, 0, 0, 0, 0, 0, 0, 10}, {0, 1, 1, 0, 0, 0, 0, 0, 0, 10})
+                   Solve()
+                   Assert.Equal(7, output1.Problem.RowCount)
+                   Assert.Equal("20", Beside("Gross REQ.", output1.Problem, 5))
                End Sub)
     End Sub
 
@@ -290,6 +313,15 @@ Public Class ModulesBTests
                    Solve()
                    ' The relaxation gives 41.25 at (2.25, 3.75); the best integer point is (0, 5).
                    Assert.Equal({"0", "5", "40"}, {Shown("X 1", 2), Shown("X 2", 2), Shown("Solution value", 2)})
+                   ' 2x1 + 2x2 = 3 has the relaxation x1 + x2 = 1.5 but no integer point: no variable
+                   ' is listed and the iterations say infeasible.
+                   dataHasBeenModified = False   ' as after a save
+                   NewProblem("Integer and Mixed Integer Programming", "", 1, 2)
+                   User.Enter({1, 1}, {2, 2, Nothing, 3})
+                   Pick(2, 3, 1)
+                   Solve()
+                   Assert.Null(Shown("X 1", 0))
+                   Assert.Equal("Infeasible", CStr(Window(2).Item(3, 0).Value))
                End Sub)
     End Sub
 
@@ -305,6 +337,11 @@ Public Class ModulesBTests
                    Dim summary = Window(2)
                    Assert.Equal({"6", "2"}, {Beside("X 1", summary), Beside("X 2", summary)})
                    Assert.Equal({"2", "0"}, {Beside("Priority 1", summary), Beside("Priority 2", summary)})
+                   ' The final tableau has the 3 goal rows, priorities 2 and 1, and last the
+                   ' hard-constraint row, whose RHS of 0 says x1 + x2 <= 8 holds.
+                   Dim tableau = Window(1)
+                   Assert.Equal(6, tableau.RowCount)
+                   Assert.Equal("0", CStr(tableau.Item(tableau.ColumnCount - 1, 5).Value))
                End Sub)
     End Sub
 End Class

@@ -37,6 +37,9 @@ Public Class ModulesCTests
                          {Nothing, Nothing, 2, 5, 8, Nothing, Nothing, Nothing, Nothing, "A"})
                    Solve()
                    Assert.Equal("2.78", Shown("Project", 17))   ' (8/6)² + (6/6)²
+                   For col As Integer = 3 To 5   ' the optimistic, most likely and pessimistic times
+                       Assert.True(output1.Problem.Columns(col).Visible, output1.Problem.Columns(col).HeaderText)
+                   Next
                    NewProblem("Project Management (PERT/CPM)", "Crashing", 2)
                    Enter({Nothing, Nothing, Nothing, Nothing, Nothing, 3, 2, 10, 20, "-"},
                          {Nothing, Nothing, Nothing, Nothing, Nothing, 4, 3, 10, 30, "A"})

@@ -27,4 +27,24 @@ Public Class ModulesDTests
                    Assert.Equal("2.582", Shown("Sample standard deviation", 1))
                End Sub)
     End Sub
+
+    <Fact>
+    Sub NormalDistributionGivesTailProbabilitiesAndTheCutoff()
+        Ui.Run(Sub()
+                   ' One-tailed cutoff with .025 to its right: z = 1.96.
+                   NewProblem("Statistics", "Normal Distribution", 0, options:=Sub(c) c.option11.Checked = True)
+                   pom.My.MyProject.Forms.results.optscale0.Checked = True   ' One-tailed
+                   Enter({0}, {1}, {0.025})
+                   Solve()
+                   Assert.Equal("1.96", Shown("Cutoff", 1))
+               End Sub)
+        Ui.Run(Sub()
+                   ' One cutoff above the mean: P(X > 1.96) = 1 - .975, shown as a percent.
+                   NewProblem("Statistics", "Normal Distribution", 0, options:=Sub(c) c.option12.Checked = True)
+                   pom.My.MyProject.Forms.results.optscale0.Checked = True
+                   Enter({0}, {1}, {1.96})
+                   Solve()
+                   Assert.Equal("2.5%", Shown("Probability to the right of the cutoff", 1))
+               End Sub)
+    End Sub
 End Class
