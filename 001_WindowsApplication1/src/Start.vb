@@ -1,9 +1,10 @@
 Imports Microsoft.Office.Interop
 
 ''' <summary>
-''' The converter's start. The main program (results.5.vb) passes "tempfile$target": the problem
-''' it wrote with ioWrite and the name of the problem's file. The workbook is saved under that
-''' name with the extension .xlsx, so the problem's own file is not overwritten.
+''' The converter's start. The main program (results.HandleFileCommands.vb) passes
+''' "tempfile$target": the problem it wrote with ioWrite and the name of the problem's file. The
+''' workbook is saved under that name with the extension .xlsx, so the problem's own file is not
+''' overwritten.
 ''' </summary>
 Module Start
     Sub Main()
