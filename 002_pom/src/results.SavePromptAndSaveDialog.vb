@@ -37,18 +37,17 @@ Partial Public Class results
         If dataHasBeenModified Then
             emes1 = ""
             answer = errors(6, emes1)
-            ' 6, 7 and 2 are the Yes, No and Cancel results.
-            If answer = 6 Then
+            If answer = MsgBoxResult.Yes Then
                 If fName <> "" Then
                     saveit(2)
                 Else
                     saveit(0)
                 End If
                 dataHasBeenModified = False
-            ElseIf answer = 7 Then
+            ElseIf answer = MsgBoxResult.No Then
                 ' Choosing No drops the changes by clearing the flag without writing.
                 dataHasBeenModified = False
-            ElseIf answer = 2 Then    'cancel selected
+            ElseIf answer = MsgBoxResult.Cancel Then
                 hfType = 2
                 If hfType = 25 Then
                     hfType = 0
@@ -127,7 +126,7 @@ SaveItStart:
                         "Replace existing file?"
                         tle = msgTitle & " Save file/problem"
                         ans = MsgBox(rmesx, MsgBoxStyle.YesNo + MsgBoxStyle.Question, tle)
-                        If ans = 7 Then Continue Do   'restart the loop at the top
+                        If ans = MsgBoxResult.No Then Continue Do   'restart the loop at the top
                     End If
                 Else
                     If UCase(rightx(fName, 4)) <> "." & UCase(dectemp) Then
