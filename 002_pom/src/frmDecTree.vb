@@ -1133,7 +1133,6 @@ Public Class frmDecTree
     ''' form width 602 give moveToX 124.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim img As Bitmap = printImage
         Dim formWidth, formHeight, moveToX, moveToY As Int32
 
         formWidth = Me.ClientSize.Width
@@ -1152,9 +1151,8 @@ Public Class frmDecTree
                 moveToY = 0
             End If
 
-            Dim rect As New Rectangle(moveToX, moveToY, _
-                Convert.ToInt32(formWidth), Convert.ToInt32(formHeight))
-            e.Graphics.DrawImage(CType(img, Image), rect)
+            Dim rect As New Rectangle(moveToX, moveToY, formWidth, formHeight)
+            e.Graphics.DrawImage(printImage, rect)
         End With
 
     End Sub

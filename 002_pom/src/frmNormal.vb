@@ -1025,7 +1025,6 @@ Public Class frmNormal
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim bm As Bitmap = printImage
         Dim X As Integer
         Dim Y As Integer
         Dim Width As Integer = Me.ClientSize.Width
@@ -1042,9 +1041,9 @@ Public Class frmNormal
         Else
             Y = 0
         End If
-        Dim rect1 As Rectangle = New Rectangle(X, Y, Convert.ToInt32(Width), Convert.ToInt32(Height))
+        Dim rect1 As Rectangle = New Rectangle(X, Y, Width, Height)
 
-        e.Graphics.DrawImage(bm, rect1)
+        e.Graphics.DrawImage(printImage, rect1)
     End Sub
 
     Private Sub frmNormal_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick

@@ -83,8 +83,6 @@ Partial Public Class graphout
         printImage.Dispose()
     End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' the duplicate image of the form
-        Dim bmp As Bitmap = printImage
         Dim x, y As Integer
         Dim fwidth As Integer = Me.ClientSize.Width
         Dim fheight As Integer = Me.ClientSize.Height
@@ -107,9 +105,9 @@ Partial Public Class graphout
             End If
         End With
         ' create a new rectangle with the new size
-        Dim rect As New Rectangle(x, y, Convert.ToInt32(fwidth), Convert.ToInt32(fheight))
+        Dim rect As New Rectangle(x, y, fwidth, fheight)
         ' draw the image
-        e.Graphics.DrawImage(bmp, rect)
+        e.Graphics.DrawImage(printImage, rect)
     End Sub
 
     Private Sub CheckStatBar_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckStatBar.CheckedChanged, CheckStatLineOnBar.CheckedChanged, CheckStatFreqChart.CheckedChanged
