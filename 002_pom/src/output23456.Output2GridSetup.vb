@@ -741,7 +741,6 @@ nextRow:
 
             ssAllowInput(Problem, 1)
             loadRowOutput2()
-skipRow:
         End With
     End Sub
 End Module
