@@ -7,7 +7,7 @@ Partial Module output23456
     Sub createresults2()
         Dim row0 As Boolean
         Dim rowShown As Integer, r0 As Integer, wr As Integer, itemIndex As Integer, ncol2 As Integer, factor1 As Integer, deltaRows As Integer
-        Dim identation, c, item, yp0, ycol_end, f, m, nocol, ncol1, delta
+        Dim identation, c, item, ycol_end, f, m, nocol, ncol1, delta
         Dim y As String
         Dim Problem As DataGridView = output2.Problem
         With Problem

@@ -12,7 +12,7 @@ Partial Module solvePOM
         Dim wt As Object
         Dim mformu As Boolean
         Dim Problem As DataGridView
-        Dim r1, longest, nstinex, basealgnum, ccount, prob, nextEvent, ir, nc, ns, tint As Integer
+        Dim r1, longest, nstinex, basealgnum, ccount, prob, nextEvent, ir, nc, ns As Integer
         Dim albsum2, al_maxact, cycfracx, tolrncd, mworkcntr, elapsedwork As Single
         Dim yd As String
         Dim ydd As String
