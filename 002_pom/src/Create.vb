@@ -1140,8 +1140,6 @@ Skip_booknumber_Eldavex:
                 Case "REL"
                     'Screens this for parallel models earlier
                     hScrolls2.Minimum = 1
-                Case "DEC"
-                    hScrolls2.Maximum = 10
                 Case "BRE"
                     hScrolls2.Maximum = 5
                 Case "FOR"

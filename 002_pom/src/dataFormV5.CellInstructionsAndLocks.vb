@@ -300,14 +300,6 @@ Partial Public Class dataFormV5
                                     End If
                                 End If
                             End If
-                        Case Is = "STA"
-                            If minmaxtog = 1 Then
-                                instret = "Enter the numerical value of " & vertCellName
-                            ElseIf colError = 1 Then
-                                instret = "Enter the midpoint of " & vertCellName
-                            Else
-                                instret = "Enter the frequency (number of occurrences) for " & vertCellName
-                            End If
                         Case Is = "BRE"
 
                             cell_input_type = 2
