@@ -22,7 +22,6 @@ Public Class hSplash
 
         Dim CMD As String
         sArgs = System.Environment.GetCommandLineArgs()
-        Dim z As Integer
         CMD = Environment.CommandLine
         If sArgs.Count > 1 Then
             ' the first argument after the program path becomes the input file name

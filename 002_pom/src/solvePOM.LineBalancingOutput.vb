@@ -54,8 +54,6 @@ Partial Module solvePOM
             If nstinex < cycfracx Then nstinex += 1
             minthsta = nstinex
 
-            basealgnum = method
-
             ' The For loop reuses method as its counter, so the user's choice is saved in
             ' basealgnum first. Each pass balances the whole line with one rule only to record
             ' its station count in albNumStations(method).

@@ -23,7 +23,6 @@ Partial Module solvePOM
             s = a(1, 0)
             h = a(2, 0)
             xinit = a(0, 0)
-            lead_time = a(3, 0)
             g = a(4, 0)
             multiple_solutions = True
 
