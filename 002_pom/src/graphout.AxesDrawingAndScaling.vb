@@ -104,7 +104,7 @@ Partial Public Class graphout
                 Loop
 
                 hforecolor(graph_forecolor)
-                hFontSizeSET(oldsize * 1.5)
+                hFontSizeSET(oldsize * fs)
                 mywidth = hTextwidth(mystr)
 
 
@@ -114,7 +114,7 @@ Partial Public Class graphout
                     If grprintnow Then
                         currentPoint.X = gxmin + (gxmax - gxmin) / 2 - mywidth / 2
                     Else
-                        currentPoint.X = Me.Left + MeWidth / 2 - mywidth / 2
+                        currentPoint.X = MeWidth / 2 - mywidth / 2
                     End If
                 End If
                 currentPoint.X = currentPoint.X * grZoom.Value / 100
@@ -149,7 +149,7 @@ Partial Public Class graphout
                     If grprintnow Then
                         currentPoint.X = gxmin + (gxmax - gxmin) / 2 - mywidth / 2
                     Else
-                        currentPoint.X = Me.Left + MeWidth / 2 - mywidth / 2
+                        currentPoint.X = MeWidth / 2 - mywidth / 2
                     End If
                 End If
                 'Version 4.93 zoom
