@@ -260,7 +260,7 @@ getfolderdone:
         End If
         If fname = "" Then Exit Sub
         ' Errors from Dir or GetAttr go to fileinvalid, which reports the name and resumes at
-        ' ProcBegin.
+        ' ProcBegin with the dialog.
         On Error GoTo fileinvalid
         virname = Dir(fname, FileAttribute.Normal)
         If Len(virname) > 0 Then
@@ -356,6 +356,7 @@ fileinvalid:
         mymessage = "Something is wrong with the file name -  " & fname & "."
         dlgmess = " Bad file name"
         MsgBox(mymessage, , msgTitle & dlgmess)
+        isSaveit2 = 0
         Resume ProcBegin
 ioerror:
         mymessage = "We are having a problem with this file."
