@@ -285,16 +285,17 @@ pnt50:
         If method <> 1 Then
 
 
-            ' Other methods hold qlot by release period, so receipt is lead_time later.
-            For i = 0 To nrows - lead_time
-                orderRelease(i) = qlot(qlotConstant + i)
+            ' Other methods hold qlot by release period, so receipt is lead_time later. Releases
+            ' before period 0 have no row, but their receipts count.
+            For i = 1 - lead_time To nrows - lead_time
+                If i >= 0 Then orderRelease(i) = qlot(qlotConstant + i)
                 j = i + lead_time
                 orderReceipt(j) = qlot(qlotConstant + i)
             Next
         Else
             ' Method 1 holds qlot by receipt period, so release is lead_time earlier.
-            For i = lead_time To nrows
-                orderRelease(i - lead_time) = qlot(qlotConstant + i)
+            For i = 1 To nrows
+                If i >= lead_time Then orderRelease(i - lead_time) = qlot(qlotConstant + i)
                 orderReceipt(i) = qlot(qlotConstant + i)
             Next
         End If
