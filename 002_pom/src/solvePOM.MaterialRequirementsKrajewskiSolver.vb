@@ -211,8 +211,10 @@ Partial Module solvePOM
                     If (forc > 1 And (xmrptab(itemLoop, 1, kpd) - xmrptab(itemLoop, 2, kpd) - xmrptab(itemLoop, 3, kpd)) >
                         0 AndAlso xmrptab(itemLoop, 4, kpd - 1) = 0) Then
                         For m = 2 To forc
+                            ' Periods past the last have no needs or columns.
+                            If kpd + m - 1 > nPds Then Exit For
                             xou = xou + xmrptab(itemLoop, 1, kpd + m - 1)
-                            If (a(k, 1) > 0) Then xou = xou - a(k, kpd + p1 + m)
+                            If (a(k, 1) > 0) Then xou = xou - a(k, kpd + p1 + m - 1)
                         Next m
                     End If ' end KRM modification
 
