@@ -1168,12 +1168,14 @@ stock1:
             ElseIf i = ABPOMQM5.invSScount + 3 Then
                 grid(0, dr).Value = "Best safety stock"
                 bestSS = ABPOMQM5.invSSoptimal
+                ' Book 3 lists reorder points, so its safety stock is the best one less a(1,1).
+                If DrawDeclIOV5.booknumber = 3 Then bestSS = bestSS - DrawDeclIOV5.a(1, 1)
                 grid(1, dr).Value = ABPOMQM5.hFrmt(bestSS)
                 ABPOMQM5.ssRowCellForeColor(grid, dr, 1, ABPOMQM5.solClranswer)
             ElseIf i = ABPOMQM5.invSScount + 4 Then
                 grid(0, dr).Value = "Revised reorder point"
                 ' Revised reorder point = a(1,1) + best safety stock.
-                grid(1, dr).Value = ABPOMQM5.hFrmt(DrawDeclIOV5.a(1, 1) + ABPOMQM5.invSSoptimal)
+                grid(1, dr).Value = ABPOMQM5.hFrmt(DrawDeclIOV5.a(1, 1) + bestSS)
                 ABPOMQM5.ssRowCellForeColor(grid, dr, 1, ABPOMQM5.solClranswer)
             ElseIf i = ABPOMQM5.invSScount + 5 Then
                 grid(0, dr).Value = "Minimal cost"
