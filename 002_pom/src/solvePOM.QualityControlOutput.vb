@@ -231,8 +231,8 @@ readSqcData:
                     betaFraction = betaIndex - Int(betaIndex)
                     ' Linear interpolation between whole percents. A risk of 0.012 gives index 1.2
                     ' and z = 0.8*2.33 + 0.2*2.05 = 2.274.
-                    zAlpha = (1 - alphaFraction) * delta(alphaIndex) + alphaFraction * delta(alphaIndex + 1)
-                    zBeta = (1 - betaFraction) * delta(betaIndex) + betaFraction * delta(betaIndex + 1)
+                    zAlpha = (1 - alphaFraction) * delta(Int(alphaIndex)) + alphaFraction * delta(Int(alphaIndex) + 1)
+                    zBeta = (1 - betaFraction) * delta(Int(betaIndex)) + betaFraction * delta(Int(betaIndex) + 1)
                     ' n = ((zAlpha + zBeta) * sigma / difference of means) squared, rounded up, at
                     ' least 1. zAlpha 1.64, zBeta 1.28, sigma 2 and means 50 and 48 give 8.53, so
                     ' n = 9.
@@ -557,7 +557,9 @@ readSqcData:
                         End Select
                     End If
                     If minmaxtog <= 2 Or nrows > 1 Then
-                        If resultsOptscale = 0 Then
+                        ' Only raw data (minmaxtog 2) has overall figures for the standard
+                        ' deviation option; rows of means always average here.
+                        If resultsOptscale = 0 Or minmaxtog <> 2 Then
                             sqcxBarBar = 0
                             sqcrBar = 0
                             For i = 1 To nrows
@@ -580,9 +582,9 @@ readSqcData:
                                         xmid = sqcxBarBar
                                         ' The factor 3 undoes the division by 3 made when
                                         ' resultsOptscale is 0, giving xbar plus or minus z times
-                                        ' value2/sqrt(n).
-                                        xtop = xmid + (value2 / sqr(sqc_n)) * nos_deviations * 3
-                                        xbot = xmid - (value2 / sqr(sqc_n)) * nos_deviations * 3
+                                        ' value2/sqrt(n); otherwise nos_deviations is z itself.
+                                        xtop = xmid + (value2 / sqr(sqc_n)) * nos_deviations * If(resultsOptscale = 0, 3, 1)
+                                        xbot = xmid - (value2 / sqr(sqc_n)) * nos_deviations * If(resultsOptscale = 0, 3, 1)
                                         sqc_z = xtop
                                         pbar = xmid
                                         sqc_aaa = xbot
