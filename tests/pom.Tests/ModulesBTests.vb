@@ -52,6 +52,26 @@ Public Class ModulesBTests
     End Sub
 
     <Fact>
+    Sub SafetyStockUnderBook3ComparesReorderPoints()
+        Ui.Run(Sub()
+                   Try
+                       booknumber = 3
+                       pom.My.MyProject.Forms.results.setAuthor()
+                       NewProblem("Inventory", "Reorder Point/Safety Stock (Discrete Distribution)", 3)
+                       ' Reorder point 50, carrying 5, stockout 40, 6 orders; demand 50, 60, 70.
+                       EnterFrom(0, {50}, {5}, {40}, {6})
+                       EnterFrom(6, {50, 0.5}, {60, 0.3}, {70, 0.2})
+                       Solve()
+                       ' Reorder point 70 has the least expected cost, 65: 20 over the 50.
+                       Assert.Equal({"65", "20", "70"}, {Beside("Minimal cost"), Beside("Best safety stock"), Beside("Revised reorder point")})
+                   Finally
+                       booknumber = 1
+                       pom.My.MyProject.Forms.results.setAuthor()
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub QuantityDiscountTakesTheCheapestPriceBreak()
         Ui.Run(Sub()
                    NewProblem("Inventory", "Quantity Discount Model", 3)
@@ -220,6 +240,13 @@ Public Class ModulesBTests
                    Dim summary = Window(2)
                    Assert.Equal("500", Beside("Lot for lot", summary, 4))
                    Assert.Equal("320", Beside("Part Period Balancing", summary, 4))
+                   ' Lead time 2: the lots for periods 1 and 2 are released before period 1 and
+                   ' still received, so every rule costs the same.
+                   pom.My.MyProject.Forms.results.EDITDATAtsm.PerformClick()
+                   EnterFrom(4, {Nothing, Nothing, Nothing, Nothing, 2})
+                   Solve()
+                   Assert.Equal("320", Beside("Total cost =", output1.Problem))
+                   Assert.Equal("500", Beside("Lot for lot", Window(2), 4))
                End Sub)
     End Sub
 
@@ -297,6 +324,15 @@ Public Class ModulesBTests
                        ' The same plan as book 1's above: release 10 in period 3, the part's 15 in period 1.
                        Dim grid = output1.Problem
                        Assert.Equal({"10", "15", "15"}, {CStr(grid.Item(4, 6).Value), CStr(grid.Item(4, 11).Value), CStr(grid.Item(2, 13).Value)})
+                       ' Combining periods (first option, count 14 on the part): its needs of 10
+                       ' in periods 5 and 6, less the 5 scheduled for period 6, make one order of
+                       ' 15 released in period 4; the count runs past the last period.
+                       dataHasBeenModified = False
+                       NewProblem("Material Requirements Planning", "", 2, 7)
+                       options.option11.Checked = True
+                       EnterFrom(0, {0, 1, 1, 0, 0, 0, 0, 0, 0, 0, 0, 10, 10}, {1, 1, 1, 0, 14, 0, 0, 0, 0, 0, 0, 5, 0})
+                       Solve()
+                       Assert.Equal("15", CStr(output1.Problem.Item(5, 13).Value))
                    Finally
                        options.Close()
                        booknumber = 1

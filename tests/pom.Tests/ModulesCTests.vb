@@ -106,6 +106,42 @@ Public Class ModulesCTests
     End Sub
 
     <Fact>
+    Sub VariablesSamplingInterpolatesTheRiskTable()
+        Ui.Run(Sub()
+                   NewProblem("Quality Control", "Variables sampling", 0)
+                   Enter({50}, {48}, {0.016}, {0.1}, {2})
+                   Solve()
+                   ' z for 1.6% lies .6 of the way from 2.33 to 2.05: 2.162; with 1.28 for 10%,
+                   ' n = (3.442 * 2 / 2)^2 = 11.85, rounded up.
+                   Assert.Equal("12", Beside("Sample Size"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Sub XBarChartOfMeansWithThePopulationStandardDeviation()
+        Ui.Run(Sub()
+                   Try
+                       ' Standard deviation picked as the spread of a raw-data chart stays for the next.
+                       NewProblem("Quality Control", "x-bar and R-bar Charts", 2, 3, Sub(c) c.option12.Checked = True)
+                       Enter({10, 12})
+                       Main.optscale0.Checked = True
+                       Main.optScale1.Checked = True
+                       dataHasBeenModified = False
+                       NewProblem("Quality Control", "x-bar and R-bar Charts", 3, 0, Sub(c) c.option13.Checked = True)
+                       Enter({10}, {12}, {14})
+                       Main.scrollTexts1.Value = 4   ' sample size
+                       Main.scrollTexts2.Value = 2   ' population standard deviation
+                       Solve()
+                       ' 4 sigma: 12 plus or minus 4 * 2 / sqrt(4).
+                       Assert.Equal({"16", "12", "8"}, {Beside("UCL"), Beside("CL (Center line)"), Beside("LCL")})
+                   Finally
+                       resultsOptscale = 0
+                       Main.optscale0.Checked = True
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Sub MixedSystemMultipliesItsParallelStages()
         Ui.Run(Sub()
                    NewProblem("Reliability", "Mixed", 2, 2)
