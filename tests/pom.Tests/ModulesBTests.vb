@@ -329,6 +329,7 @@ Public Class ModulesBTests
                        ' 15 released in period 4; the count runs past the last period.
                        dataHasBeenModified = False
                        NewProblem("Material Requirements Planning", "", 2, 7)
+                       options = pom.My.MyProject.Forms.mrpKRM   ' closed and shown anew by the new problem
                        options.option11.Checked = True
                        EnterFrom(0, {0, 1, 1, 0, 0, 0, 0, 0, 0, 0, 0, 10, 10}, {1, 1, 1, 0, 14, 0, 0, 0, 0, 0, 0, 5, 0})
                        Solve()
