@@ -285,8 +285,9 @@ pnt50:
         If method <> 1 Then
 
 
-            ' Other methods hold qlot by release period, so receipt is lead_time later. Releases
-            ' before period 0 have no row, but their receipts count.
+            ' Other methods hold qlot by release period, so receipt is lead_time later.
+            ' orderRelease starts at period 0, so earlier releases are not kept, but their receipts
+            ' count.
             For i = 1 - lead_time To nrows - lead_time
                 If i >= 0 Then orderRelease(i) = qlot(qlotConstant + i)
                 j = i + lead_time
